@@ -1,6 +1,9 @@
 Imports System.IO
 Imports System.Security.Cryptography
 Imports System.Text
+Imports Org.BouncyCastle.Crypto.Parameters
+Imports Org.BouncyCastle.OpenSsl
+Imports Org.BouncyCastle.Security
 
 Public Class Cls_ValidadorLicenca
     Public Shared Function ValidarArquivo(
@@ -59,7 +62,8 @@ Public Class Cls_ValidadorLicenca
         Try
             Using RsaLicenca As RSA = RSA.Create()
 
-                RsaLicenca.ImportFromPem(ChavePublicaPem)
+                Dim ChavePublica = CType(New PemReader(New StringReader(ChavePublicaPem)).ReadObject(), RsaKeyParameters)
+                RsaLicenca.ImportParameters(DotNetUtilities.ToRSAParameters(ChavePublica))
 
                 Dim DadosBytes = Encoding.UTF8.GetBytes(LicencaTexto)
 

@@ -58,7 +58,7 @@ Public Class Frm_Atualizacoes
         DGV_Versoes.Columns("Situação").Width = 200
         DGV_Versoes.ClearSelection()
 
-        LBL_Versao.Text = "OBMEFEN " & FileVersionInfo.GetVersionInfo(Environment.ProcessPath).FileVersion &
+        LBL_Versao.Text = "OBMEFEN " & FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion &
                           "   ·   VERIFICADO ÀS " & Now().ToString("HH:mm")
 
         TXT_Status.Text = If(VR_QT_Atualizar = 0, "TODOS OS MÓDULOS ESTÃO EM DIA...", VR_QT_Atualizar & " MÓDULO(S) COM ATUALIZAÇÃO. TECLE F5 PARA ATUALIZAR...")

@@ -1,5 +1,7 @@
 Imports System.Data.SqlClient
 Imports Microsoft.Win32
+Imports System.Net.NetworkInformation
+Imports System.Net.Sockets
 
 ''' <summary>
 ''' Registers this workstation. A positive VR_ID_MAQ means it is registered and that id is stored in
@@ -80,6 +82,24 @@ Public Class Frm_ConfigMaq
             Chave.SetValue("ID_Maq", VR_ID_MAQ, RegistryValueKind.DWord)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The first IPv4 address of an interface that is up and is not the loopback; "" when there is
+    ''' none.
+    ''' </summary>
+    Private Function ObterIPMaquina() As String
+        For Each Placa As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
+            If Placa.OperationalStatus <> OperationalStatus.Up OrElse Placa.NetworkInterfaceType = NetworkInterfaceType.Loopback Then Continue For
+
+            For Each Endereco In Placa.GetIPProperties().UnicastAddresses
+                If Endereco.Address.AddressFamily = AddressFamily.InterNetwork AndAlso Not Net.IPAddress.IsLoopback(Endereco.Address) Then
+                    Return Endereco.Address.ToString()
+                End If
+            Next
+        Next
+
+        Return ""
+    End Function
 
     Private Function ObterIDMaquina() As Integer
         Try

@@ -196,7 +196,7 @@ Public Class Frm_InstalarModulos
 				Directory.CreateDirectory(PastaModulo)
 			End If
 
-			ZipFile.ExtractToDirectory(CaminhoZIP, PastaModulo, True)
+			Modulo_Atualizacao.ExtrairZip(CaminhoZIP, PastaModulo)
 
 			Dim CaminhoExe As String = Modulo_Caminhos.ObterCaminhoExeModulo(Modulo)
 

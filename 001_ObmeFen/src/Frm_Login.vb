@@ -542,7 +542,7 @@ Public Class Frm_Login
             End If
 
             Dim senhaDigitada As String = txtSenha.Text
-            ' Uppercase hex of a SHA-256. The comparison is case-sensitive and ToHexString
+            ' Uppercase hex of a SHA-256. The comparison is case-sensitive and BitConverter
             ' produces uppercase, so this literal must stay uppercase.
             Dim senhaCorreta As String = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235"
 
@@ -570,7 +570,7 @@ Public Class Frm_Login
         Using sha As SHA256 = SHA256.Create()
             Dim bytes = Encoding.UTF8.GetBytes(Senha)
             Dim hash = sha.ComputeHash(bytes)
-            Return Convert.ToHexString(hash)
+            Return BitConverter.ToString(hash).Replace("-", "")
         End Using
 
     End Function

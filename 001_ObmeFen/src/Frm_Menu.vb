@@ -908,7 +908,7 @@ Public Class Frm_Menu
 
         ' dwTime e um contador de 32 bits que volta a zero a cada ~49 dias;
         ' a diferenca e feita modulo 2^32 para atravessar a virada
-        Dim agora As ULong = CULng(Environment.TickCount64) And &HFFFFFFFFUL
+        Dim agora As ULong = CULng(CLng(Environment.TickCount) And &HFFFFFFFFL)
         Dim ultimaEntrada As ULong = info.dwTime
 
         ' Example: last input at tick 4294967000 and now at 200, after the counter wrapped, give
@@ -2043,15 +2043,15 @@ Public Class Frm_Menu
     ' 256 bits
     Private Function GerarHashSenha(Senha As String) As String
 
-        ' Takes the UTF-8 bytes of the text and hashes them with SHA-256. Convert.ToHexString
-        ' always returns 64 uppercase hex characters, and an empty password still hashes.
+        ' Takes the UTF-8 bytes of the text and hashes them with SHA-256. BitConverter.ToString,
+        ' without its dashes, always returns 64 uppercase hex characters, and an empty password still hashes.
         Using sha As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
 
             Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(Senha)
 
             Dim hash As Byte() = sha.ComputeHash(bytes)
 
-            Return Convert.ToHexString(hash)
+            Return BitConverter.ToString(hash).Replace("-", "")
 
         End Using
 

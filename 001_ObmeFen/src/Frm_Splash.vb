@@ -281,6 +281,9 @@ Public Class Frm_Splash
             AdicionarStatus("INICIANDO OBMEFEN...")
             AtualizarProgresso(5)
 
+            ' TRAZ AS CONFIGURAÇÕES ANTIGAS PARA HKCU\A3Net
+            Cfg_Registro.MigrarSePreciso()
+
             ' LIMPANDO ZIPS ANTIGOS
             LimparAntigos()
             Await Task.Delay(300)
@@ -355,7 +358,7 @@ Public Class Frm_Splash
                 If SistemaAtualizado Then
                     AdicionarStatus("REABRINDO O OBMEFEN...")
                     Await Task.Delay(800)
-                    Dim startInfo As New ProcessStartInfo(Environment.ProcessPath)
+                    Dim startInfo As New ProcessStartInfo(Application.ExecutablePath)
                     startInfo.UseShellExecute = True
                     Process.Start(startInfo)
                     End

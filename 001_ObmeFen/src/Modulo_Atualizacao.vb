@@ -247,7 +247,7 @@ Public Module Modulo_Atualizacao
 
             Progresso?.Report("EXTRAINDO " & Modulo.Nome & "...")
 
-            Await Task.Run(Sub() ZipFile.ExtractToDirectory(ArquivoZip, PastaDestino, True))
+            Await Task.Run(Sub() ExtrairZip(ArquivoZip, PastaDestino))
 
             If Not File.Exists(Path.Combine(PastaDestino, Modulo.Exe)) Then
                 Throw New Exception("O EXECUTÁVEL NÃO FOI LOCALIZADO APÓS A ATUALIZAÇÃO: " & Modulo.Exe)
@@ -275,6 +275,32 @@ Public Module Modulo_Atualizacao
         End Try
 
     End Function
+
+
+    '===============================================================================
+    ' EXTRAI O ZIP NA PASTA, SOBRESCREVENDO OS ARQUIVOS QUE JÁ EXISTEM
+    Public Sub ExtrairZip(ArquivoZip As String, Pasta As String)
+
+        Using Zip As ZipArchive = ZipFile.OpenRead(ArquivoZip)
+
+            For Each Entrada In Zip.Entries
+
+                Dim Destino As String = Path.Combine(Pasta, Entrada.FullName)
+
+                ' ENTRADA SEM NOME É UMA PASTA
+                If Entrada.Name = "" Then
+                    Directory.CreateDirectory(Destino)
+                    Continue For
+                End If
+
+                Directory.CreateDirectory(Path.GetDirectoryName(Destino))
+                Entrada.ExtractToFile(Destino, True)
+
+            Next
+
+        End Using
+
+    End Sub
 
 
     '===============================================================================

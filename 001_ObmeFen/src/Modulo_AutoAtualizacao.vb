@@ -11,7 +11,7 @@ Public Module Modulo_AutoAtualizacao
     Public Function VersaoAtual() As Version
 
         Dim VR_Versao As Version = Nothing
-        Version.TryParse(FileVersionInfo.GetVersionInfo(Environment.ProcessPath).FileVersion, VR_Versao)
+        Version.TryParse(FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion, VR_Versao)
 
         Return If(VR_Versao, New Version(0, 0, 0, 0))
 
@@ -88,13 +88,13 @@ Public Module Modulo_AutoAtualizacao
 
             Progresso.Report("INSTALANDO A NOVA VERSÃO...")
 
-            Await Task.Run(Sub() ZipFile.ExtractToDirectory(ZipDestino, ArquivosExtraidos, True))
+            Await Task.Run(Sub() ExtrairZip(ZipDestino, ArquivosExtraidos))
 
             Try
 
                 For Each Arquivo In Directory.GetFiles(ArquivosExtraidos, "*", SearchOption.AllDirectories)
 
-                    Dim Destino = Path.Combine(Raiz, Path.GetRelativePath(ArquivosExtraidos, Arquivo))
+                    Dim Destino = Path.Combine(Raiz, Arquivo.Substring(ArquivosExtraidos.Length).TrimStart("\"c, "/"c))
 
                     Directory.CreateDirectory(Path.GetDirectoryName(Destino))
 
@@ -114,7 +114,7 @@ Public Module Modulo_AutoAtualizacao
 
                 Dim VersaoInstalada As Version = Nothing
 
-                Version.TryParse(FileVersionInfo.GetVersionInfo(Environment.ProcessPath).FileVersion, VersaoInstalada)
+                Version.TryParse(FileVersionInfo.GetVersionInfo(Application.ExecutablePath).FileVersion, VersaoInstalada)
 
                 If VersaoInstalada Is Nothing OrElse VersaoInstalada < Sistema.Versao Then
 

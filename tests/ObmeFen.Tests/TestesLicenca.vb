@@ -1,0 +1,51 @@
+Public Class TestesLicenca
+    Inherits Apoio
+
+    Private Function Escrever(Nome As String, ParamArray Linhas() As String) As String
+        Dim Caminho = Path.Combine(Pasta, Nome)
+        File.WriteAllLines(Caminho, Linhas, Text.Encoding.UTF8)
+        Return Caminho
+    End Function
+
+    <Theory>
+    <InlineData("sem-chave", "CHAVE PÚBLICA NÃO LOCALIZADA.")>
+    <InlineData("sem-assinatura", "A LICENÇA NÃO POSSUI ASSINATURA DIGITAL.")>
+    <InlineData("assinatura-nao-base64", "A ASSINATURA DA LICENÇA POSSUI FORMATO INVÁLIDO.")>
+    Public Sub ValidarArquivo_RecusaSemPrecisarDeChave(Caso As String, Mensagem As String)
+        Dim Licenca = Escrever("licenca.lic", "ID_Cliente=7", If(Caso = "sem-assinatura", "", If(Caso = "assinatura-nao-base64", "ASSINATURA=@@nao base64@@", "ASSINATURA=AAAA")))
+        Dim Chave = If(Caso = "sem-chave", Path.Combine(Pasta, "nao-existe.pem"), Escrever("chave.pem", "-----BEGIN PUBLIC KEY-----", "-----END PUBLIC KEY-----"))
+
+        Dim Erro = Assert.ThrowsAny(Of Exception)(Function() Cls_ValidadorLicenca.ValidarArquivo(Licenca, Chave))
+        Assert.Equal(Mensagem, Erro.Message)
+    End Sub
+
+    <Fact>
+    Public Sub ValidarArquivo_ChaveQueNaoEPemRecusa()
+        Dim Licenca = Escrever("licenca.lic", "ID_Cliente=7", "ASSINATURA=" & Convert.ToBase64String(New Byte(255) {}))
+        Dim Chave = Escrever("chave.pem", "isto não é uma chave")
+
+        Assert.ThrowsAny(Of Exception)(Function() Cls_ValidadorLicenca.ValidarArquivo(Licenca, Chave))
+    End Sub
+
+    <Fact>
+    Public Sub CarregarArquivo_LeOsCamposEIgnoraAAssinatura()
+        Dim Caminho = Escrever("licenca.lic", "ID_Cliente=42", "DS_Cliente=Construtora Exemplo", "NR_Licenca=ABC-123",
+                               "DT_Val=31/12/2030", "QT_Maquinas=3", "DS_Modulos=GEMP, GF,GS", "ASSINATURA=AAAA")
+
+        Dim Licenca = Cls_Licenca.CarregarArquivo(Caminho)
+
+        Assert.Equal(42, Licenca.VR_ID_Cliente)
+        Assert.Equal("Construtora Exemplo", Licenca.VR_DS_Cliente)
+        Assert.Equal("ABC-123", Licenca.VR_NR_Licenca)
+        Assert.Equal(New Date(2030, 12, 31), Licenca.VR_DT_Val)
+        Assert.Equal(3, Licenca.VR_QT_Maquinas)
+        Assert.Equal({"GEMP", "GF", "GS"}, Licenca.VR_DS_Modulos)
+    End Sub
+
+    <Fact>
+    Public Sub CarregarArquivo_AusenteOuIlegivelDaNothing()
+        Assert.Null(Cls_Licenca.CarregarArquivo(Path.Combine(Pasta, "nao-existe.lic")))
+        Assert.Null(Cls_Licenca.CarregarArquivo(Escrever("ruim.lic", "ID_Cliente=7", "DT_Val=2030-12-31")))
+    End Sub
+
+End Class
