@@ -342,13 +342,13 @@ Public Class Frm_InstalarModulos
 			End If
 
 			Dim CaminhoLocal As String = Path.Combine(PastaTemp, Modulo.Zip)
-			Dim CaminhoServidor As String = "/obmefen/modulos".TrimEnd("/"c) & "/" & Modulo.Zip
+			Dim CaminhoServidor As String = PastaModulosFTP.TrimEnd("/"c) & "/" & Modulo.Zip
 
 			If File.Exists(CaminhoLocal) Then
 				File.Delete(CaminhoLocal)
 			End If
 
-			Using Cliente As New AsyncFtpClient("ftp.modulos.example", "<FTP_USER>", "<FTP_PASSWORD>", 21)
+			Using Cliente As New AsyncFtpClient(Host, UsuarioFTP, Senha, Porta)
 				Cliente.Config.EncryptionMode = FtpEncryptionMode.Auto
 
 				TSS_Status.Text = "CONECTANDO AO SERVIDOR..."

@@ -571,10 +571,10 @@ Public Class Frm_Splash
     ' BAIXA O MANIFESTO DO SERVIDOR DE ATUALIZAÇÕES
     Private Async Function CarregarManifestoServidor() As Task(Of String)
         Using Cliente As New FluentFTP.AsyncFtpClient(
-        "ftp.updates.example",
-        "FTP_USER",
-        "FTP_PASSWORD",
-        21,
+        Host,
+        UsuarioFTP,
+        Senha,
+        Porta,
         Nothing,
         Nothing)
 
@@ -586,7 +586,7 @@ Public Class Frm_Splash
                 AdicionarStatus("CONEXÃO COM O SERVIDOR A3 REALIZADA.")
 
                 Dim Existe As Boolean =
-                    Await Cliente.FileExists("/obmefen/manifesto.txt")
+                    Await Cliente.FileExists(ArquivoManifesto)
 
                 If Not Existe Then
                     AdicionarStatus("ERRO: MANIFESTO DE MÓDULOS NÃO LOCALIZADO.")
@@ -597,7 +597,7 @@ Public Class Frm_Splash
 
                 Dim BytesArquivo As Byte() =
                     Await Cliente.DownloadBytes(
-                        "/obmefen/manifesto.txt",
+                        ArquivoManifesto,
                         Threading.CancellationToken.None)
 
                 Dim ConteudoManifesto As String =

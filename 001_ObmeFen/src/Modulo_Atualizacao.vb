@@ -316,12 +316,12 @@ Public Module Modulo_Atualizacao
             Throw New Exception("O ARQUIVO ZIP DO MÓDULO " & Modulo.Nome & " NÃO FOI INFORMADO.")
         End If
 
-        Dim CaminhoRemoto As String = "/obmefen/modulos/" & Modulo.Zip
+        Dim CaminhoRemoto As String = PastaModulosFTP & "/" & Modulo.Zip
 
-        Dim Ftp As New AsyncFtpClient("ftp.atualizacoes.example",
-                                      "USUARIO_FTP",
-                                      "SENHA_FTP",
-                                      21)
+        Dim Ftp As New AsyncFtpClient(Host,
+                                      UsuarioFTP,
+                                      Senha,
+                                      Porta)
 
         Ftp.Config.EncryptionMode = FtpEncryptionMode.Auto
         Ftp.Config.DataConnectionType = FtpDataConnectionType.PASV
@@ -403,7 +403,7 @@ Public Module Modulo_Atualizacao
             End While
 
             Throw New Exception("ERRO AO BAIXAR O MÓDULO " & Modulo.Nome & "." & vbCrLf &
-                                "SERVIDOR: ftp.atualizacoes.example:" & (21).ToString() & vbCrLf &
+                                "SERVIDOR: " & Host & ":" & Porta.ToString() & vbCrLf &
                                 "ARQUIVO: " & CaminhoRemoto & vbCrLf & vbCrLf &
                                 TextoErro,
                                 ErroDownload)

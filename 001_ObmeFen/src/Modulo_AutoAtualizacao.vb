@@ -66,7 +66,7 @@ Public Module Modulo_AutoAtualizacao
 
             Progresso.Report($"NOVA VERSÃO DO OBMEFEN: {VR_VersaoAtual.ToString} → {Sistema.Versao.ToString}. BAIXANDO...")
 
-            Using Ftp As New AsyncFtpClient("ftp.servidor-atualizacao.example", "<USUARIO_FTP>", "<SENHA_FTP>", 21)
+            Using Ftp As New AsyncFtpClient(Host, UsuarioFTP, Senha, Porta)
 
                 Ftp.Config.EncryptionMode = FtpEncryptionMode.Explicit
                 Ftp.Config.ValidateAnyCertificate = False
@@ -78,7 +78,7 @@ Public Module Modulo_AutoAtualizacao
 
                 Dim Download = Await Ftp.DownloadFile(
                     ZipDestino,
-                    $"/obmefen/modulos/{Sistema.Zip}",
+                    $"{PastaModulosFTP}/{Sistema.Zip}",
                     FtpLocalExists.Resume,
                     FtpVerify.None)
 
