@@ -260,8 +260,9 @@ Public Class Frm_ConfigMaq
 
                     TSS_Status.Text = "MÁQUINA GRAVADA COM SUCESSO!"
 
-                    ' Login is completed only on a successful save.
-                    Frm_Login.FinalizarLogin()
+                    ' Only a successful save closes the dialog; the login that opened it then
+                    ' reads the new ID and completes the login.
+                    DialogResult = DialogResult.OK
 
                     Return True
 

@@ -162,7 +162,7 @@ Public Class Sessao
 
         Dim E As New Escritor
         Try
-            Dim Cs As New NpgsqlConnectionStringBuilder(BasePg) With {.Username = Usuario, .Password = Senha, .Database = Banco}
+            Dim Cs As New NpgsqlConnectionStringBuilder(BasePg) With {.Username = Usuario, .Password = Senha, .Database = Banco, .Pooling = False}
             Pg = New NpgsqlConnection(Cs.ConnectionString)
             Pg.Open()
         Catch Ex As Exception
