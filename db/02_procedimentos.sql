@@ -77,3 +77,114 @@ BEGIN
     END IF;
     VR_DS_RETORNO := 'OK';
 END $$;
+
+-- The indicators released to a user (Frm_Menu's panel); with VR_IN_SoAvisos = 1 only those marked as a
+-- warning.
+CREATE FUNCTION PGMI_KPIUsuario(VR_ID_Usuario integer, VR_IN_SoAvisos smallint DEFAULT 0)
+RETURNS TABLE (ID_KPI integer, DS_Modulo varchar, DS_KPI varchar, DS_Onde varchar, VL_KPI numeric,
+               DS_Unidade varchar, TP_Sentido varchar)
+LANGUAGE sql STABLE AS $$
+    SELECT K.ID_KPI, K.DS_Modulo, K.DS_KPI, K.DS_Onde, COALESCE(V.VL_KPI, 0) AS VL_KPI, K.DS_Unidade, K.TP_Sentido
+      FROM GMI_KPI K
+      JOIN GMI_KPIUsuarios U ON U.ID_KPI = K.ID_KPI AND U.ID_Usuario = VR_ID_Usuario
+      LEFT JOIN GMI_KPIValores V ON V.ID_KPI = K.ID_KPI
+     WHERE COALESCE(VR_IN_SoAvisos, 0) = 0 OR K.IN_Aviso = 1
+     ORDER BY K.DS_Modulo, K.ID_KPI
+$$;
+
+-- The indicators of a dashboard, in its order (Painel's Frm_Painel)
+CREATE FUNCTION PGMI_PainelValores(VR_ID_Painel integer)
+RETURNS TABLE (DS_KPI varchar, DS_Modulo varchar, VL_KPI numeric, VL_Meta numeric, TP_Sentido varchar,
+               DS_Unidade varchar, DT_UltAtual timestamp)
+LANGUAGE sql STABLE AS $$
+    SELECT K.DS_KPI, K.DS_Modulo, COALESCE(V.VL_KPI, 0) AS VL_KPI, K.VL_Meta, K.TP_Sentido, K.DS_Unidade, V.DT_UltAtual
+      FROM GMI_PainelKPI P
+      JOIN GMI_KPI K ON K.ID_KPI = P.ID_KPI
+      LEFT JOIN GMI_KPIValores V ON V.ID_KPI = K.ID_KPI
+     WHERE P.ID_Painel = VR_ID_Painel
+     ORDER BY P.NR_Ordem, K.ID_KPI
+$$;
+
+-- Reminders (Frm_Lembrete). GRAVAR: a new one when VR_ID_Lembrete is 0 (its ID comes back in it), else an
+-- edit; EXCLUIR. Only the creator edits or deletes; sending to another user needs a role (Diretoria,
+-- Gerente or Coordenador), sending to everybody needs Diretoria.
+CREATE FUNCTION PGC_Lembrete(
+    INOUT VR_ID_Lembrete integer, VR_DS_Lembrete varchar(200) DEFAULT NULL, VR_DT_Lembrete timestamp DEFAULT NULL,
+    VR_TP_Repetir varchar(10) DEFAULT 'NAO', VR_ID_Empresa integer DEFAULT NULL, VR_ID_Arquivo integer DEFAULT NULL,
+    VR_IN_Todos smallint DEFAULT 0, VR_ID_UsuarioDest integer DEFAULT NULL, VR_ID_Usuario integer DEFAULT NULL,
+    VR_TP_Acao varchar(10) DEFAULT NULL, OUT VR_DS_RETORNO varchar(500))
+LANGUAGE plpgsql AS $$
+DECLARE
+    V_Criador integer;
+    V_Diretoria smallint;
+    V_Cargo smallint;
+BEGIN
+    SELECT U.IN_Diretoria, GREATEST(U.IN_Diretoria, U.IN_Gerente, U.IN_Coordenador) INTO V_Diretoria, V_Cargo
+      FROM GC_Usuarios U WHERE U.ID_Usuario = VR_ID_Usuario;
+    IF NOT FOUND THEN
+        VR_DS_RETORNO := 'ERRO: USUÁRIO NÃO ENCONTRADO.';
+        RETURN;
+    END IF;
+
+    IF COALESCE(VR_ID_Lembrete, 0) <> 0 THEN
+        SELECT L.ID_Usuario INTO V_Criador FROM GC_Lembretes L WHERE L.ID_Lembrete = VR_ID_Lembrete;
+        IF NOT FOUND THEN
+            VR_DS_RETORNO := 'ERRO: LEMBRETE NÃO ENCONTRADO.';
+            RETURN;
+        END IF;
+        IF V_Criador <> VR_ID_Usuario THEN
+            VR_DS_RETORNO := 'ERRO: SÓ QUEM CRIOU O LEMBRETE PODE ALTERÁ-LO OU EXCLUÍ-LO.';
+            RETURN;
+        END IF;
+    END IF;
+
+    IF VR_TP_Acao = 'EXCLUIR' THEN
+        DELETE FROM GC_Lembretes L WHERE L.ID_Lembrete = VR_ID_Lembrete;
+        VR_DS_RETORNO := 'LEMBRETE EXCLUÍDO.';
+        RETURN;
+    ELSIF VR_TP_Acao IS DISTINCT FROM 'GRAVAR' THEN
+        VR_DS_RETORNO := 'ERRO: AÇÃO INVÁLIDA.';
+        RETURN;
+    END IF;
+
+    IF trim(COALESCE(VR_DS_Lembrete, '')) = '' THEN
+        VR_DS_RETORNO := 'ERRO: ESCREVA O LEMBRETE.';
+        RETURN;
+    ELSIF VR_DT_Lembrete IS NULL THEN
+        VR_DS_RETORNO := 'ERRO: DATA OU HORA INVÁLIDA.';
+        RETURN;
+    ELSIF COALESCE(VR_IN_Todos, 0) = 1 AND V_Diretoria <> 1 THEN
+        VR_DS_RETORNO := 'ERRO: SÓ A DIRETORIA ENVIA LEMBRETE PARA TODOS.';
+        RETURN;
+    ELSIF VR_ID_UsuarioDest IS NOT NULL AND VR_ID_UsuarioDest <> VR_ID_Usuario AND V_Cargo <> 1 THEN
+        VR_DS_RETORNO := 'ERRO: SÓ DIRETORIA, GERÊNCIA OU COORDENAÇÃO ENVIAM LEMBRETE PARA OUTRO USUÁRIO.';
+        RETURN;
+    END IF;
+
+    IF COALESCE(VR_ID_Lembrete, 0) = 0 THEN
+        INSERT INTO GC_Lembretes (DS_Lembrete, DT_Lembrete, TP_Repetir, ID_Empresa, ID_Arquivo, IN_Todos, ID_UsuarioDest, ID_Usuario)
+        VALUES (VR_DS_Lembrete, VR_DT_Lembrete, COALESCE(VR_TP_Repetir, 'NAO'), VR_ID_Empresa, VR_ID_Arquivo,
+                COALESCE(VR_IN_Todos, 0), VR_ID_UsuarioDest, VR_ID_Usuario)
+        RETURNING ID_Lembrete INTO VR_ID_Lembrete;
+    ELSE
+        UPDATE GC_Lembretes L SET DS_Lembrete = VR_DS_Lembrete, DT_Lembrete = VR_DT_Lembrete,
+               TP_Repetir = COALESCE(VR_TP_Repetir, 'NAO'), ID_Empresa = VR_ID_Empresa, ID_Arquivo = VR_ID_Arquivo,
+               IN_Todos = COALESCE(VR_IN_Todos, 0), ID_UsuarioDest = VR_ID_UsuarioDest
+         WHERE L.ID_Lembrete = VR_ID_Lembrete;
+    END IF;
+    VR_DS_RETORNO := 'LEMBRETE GRAVADO.';
+END $$;
+
+-- File settings (Frm_ConfigArq): keeps the single row.
+CREATE FUNCTION PGA_Config(
+    VR_IN_CONFIG_API smallint, VR_DS_URL_API varchar(500), VR_DS_TOKEN_API text, VR_IN_CONFIG_PASTA_LOCAL smallint,
+    VR_DS_PASTA_RAIZ text, VR_IN_MOV_ARQUIVO smallint, OUT VR_DS_RETORNO varchar(500))
+LANGUAGE plpgsql AS $$
+BEGIN
+    INSERT INTO GA_Config (ID_Config, IN_ConfAPI, DS_URLAPI, DS_TokenAPI, IN_ConfPastaLocal, DS_PastaRaiz, IN_MovArquivo)
+    VALUES (1, VR_IN_CONFIG_API, VR_DS_URL_API, VR_DS_TOKEN_API, VR_IN_CONFIG_PASTA_LOCAL, VR_DS_PASTA_RAIZ, VR_IN_MOV_ARQUIVO)
+    ON CONFLICT (ID_Config) DO UPDATE SET IN_ConfAPI = EXCLUDED.IN_ConfAPI, DS_URLAPI = EXCLUDED.DS_URLAPI,
+        DS_TokenAPI = EXCLUDED.DS_TokenAPI, IN_ConfPastaLocal = EXCLUDED.IN_ConfPastaLocal,
+        DS_PastaRaiz = EXCLUDED.DS_PastaRaiz, IN_MovArquivo = EXCLUDED.IN_MovArquivo;
+    VR_DS_RETORNO := 'OK';
+END $$;
