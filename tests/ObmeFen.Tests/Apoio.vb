@@ -1,10 +1,13 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
 Imports Microsoft.Win32
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Shared by the tests: each test runs in a new working folder (the program's C:\EvviTro paths are
-''' relative on Linux) with the HKCU keys it touches removed.
+''' relative on Linux) with the HKCU keys it touches removed, the session empty, and a Windows Forms
+''' context, so the forms' Async handlers continue on this thread while Esperar pumps messages.
 ''' </summary>
 Public MustInherit Class Apoio
     Implements IDisposable
@@ -12,15 +15,24 @@ Public MustInherit Class Apoio
     Protected ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "obmefen-teste-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly PastaAnterior As String = Environment.CurrentDirectory
 
+    ''' <summary>The repository, five folders above tests/ObmeFen.Tests/bin/Debug/net48.</summary>
+    Public Shared ReadOnly Raiz As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", ".."))
+
     Protected Sub New()
         Directory.CreateDirectory(Pasta)
         Environment.CurrentDirectory = Pasta
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         LimparRegistro()
+        Modulo_Sessao.Limpar()
+        VR_GB_DS_ConexaoBD = Nothing : VR_GB_ID_UserSis = "" : VR_GB_NM_Usuario = "" : VR_SERVER_SELECT = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each Aberto In Application.OpenForms.Cast(Of Form)().ToList()
             Aberto.Dispose()
+        Next
+        For Each Modulo In Process.GetProcesses().Where(Function(P) P.ProcessName.StartsWith("A3"))
+            Try : Modulo.Kill() : Catch : End Try
         Next
         LimparRegistro()
         Environment.CurrentDirectory = PastaAnterior
@@ -33,15 +45,61 @@ Public MustInherit Class Apoio
         Next
     End Sub
 
-    ''' <summary>Pumps the message loop until the condition holds or the time runs out.</summary>
-    Public Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 20) As Boolean
-        Dim Limite = Date.Now.AddSeconds(Segundos)
-        Do Until Condicao()
-            If Date.Now > Limite Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return True
+    ''' <summary>Extracts the older build of a module (stubs/ftp/.antigos) where ObmeFen installs it.</summary>
+    Protected Shared Sub InstalarAntigo(Modulo As Cls_Modulos)
+        IO.Compression.ZipFile.ExtractToDirectory(Path.Combine(Raiz, "stubs", "ftp", ".antigos", Modulo.Codigo & ".zip"), ObterPastaModulo(Modulo))
+    End Sub
+
+    ''' <summary>One value read from the SQL Server stand-in.</summary>
+    Protected Shared Function Consultar(Sql As String) As Object
+        Using Ligacao As New SqlConnection(Sessao.CONEXAO), Comando As New SqlCommand(Sql, Ligacao)
+            Ligacao.Open()
+            Return Comando.ExecuteScalar()
+        End Using
     End Function
 
+    ''' <summary>Runs a statement on the SQL Server stand-in (to put the database in a test's state).</summary>
+    Protected Shared Sub Executar(Sql As String)
+        Using Ligacao As New SqlConnection(Sessao.CONEXAO), Comando As New SqlCommand(Sql, Ligacao)
+            Ligacao.Open()
+            Comando.ExecuteNonQuery()
+        End Using
+    End Sub
+
+End Class
+
+''' <summary>
+''' Answers the program's message boxes (Mono's MessageBoxForm) while a test runs: OK, or Resposta where
+''' there is a choice; keeps their texts. Tratar is called with every other open form, for dialogs.
+''' </summary>
+Public Class Mensagens
+    Implements IDisposable
+
+    Public ReadOnly Textos As New List(Of String)
+    Public Resposta As DialogResult = DialogResult.Yes
+    Public Tratar As Action(Of Form)
+    Private WithEvents Relogio As New Timer With {.Interval = 50}
+
+    Public Sub New()
+        Relogio.Start()
+    End Sub
+
+    Private Shared Function Campo(Caixa As Form, Nome As String) As Object
+        Return Caixa.GetType().GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Caixa)
+    End Function
+
+    Private Sub Relogio_Tick(sender As Object, e As EventArgs) Handles Relogio.Tick
+        For Each Aberto In Application.OpenForms.Cast(Of Form)().ToList()
+            If Aberto.GetType().Name <> "MessageBoxForm" Then
+                Tratar?.Invoke(Aberto)
+            ElseIf Aberto.DialogResult = DialogResult.None Then
+                Textos.Add(CStr(Campo(Aberto, "msgbox_text")))
+                Aberto.DialogResult = If(CType(Campo(Aberto, "msgbox_buttons"), MessageBoxButtons) = MessageBoxButtons.OK, DialogResult.OK, Resposta)
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Relogio.Dispose()
+    End Sub
 End Class

@@ -48,4 +48,56 @@ Public Class TestesLicenca
         Assert.Null(Cls_Licenca.CarregarArquivo(Escrever("ruim.lic", "ID_Cliente=7", "DT_Val=2030-12-31")))
     End Sub
 
+    <Fact>
+    Public Sub BaixarFTP_OServidorDeLicencasRecusaQualquerNumero()
+        Dim Baixando = Cls_Licenca.BaixarFTP("12345", Path.Combine(Pasta, "licenca.lic"))
+        Assert.True(Esperar(Function() Baixando.IsCompleted))
+        Assert.False(Baixando.Result)
+        Assert.False(File.Exists(Path.Combine(Pasta, "licenca.lic")))
+    End Sub
+
+    <Fact>
+    Public Sub FrmLicenca_PedeONumeroFicaSemLicencaECancela()
+        Using Tela As New Frm_Licenca
+            Tela.Show()
+            Tela.BTN_Confirmar.PerformClick()
+            Assert.Equal("INFORME O NÚMERO DA LICENÇA.", Tela.TSS_Status.Text)
+
+            Tela.TXT_NR_Licenca.Text = "ABC-999"
+            Tela.BTN_Confirmar.PerformClick()
+            Assert.True(Esperar(Function() Tela.TSS_Status.Text = "LICENÇA NÃO ENCONTRADA."), Tela.TSS_Status.Text)
+            Assert.Equal(DialogResult.None, Tela.DialogResult)
+
+            Tela.BTN_Cancelar.PerformClick()
+            Assert.Equal(DialogResult.Cancel, Tela.DialogResult)
+        End Using
+    End Sub
+
+    Private Shared Function Xdotool(Argumentos As String) As String
+        Using P = Process.Start(New ProcessStartInfo("xdotool", Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim Saida = P.StandardOutput.ReadToEnd()
+            P.WaitForExit()
+            Return Saida.Trim()
+        End Using
+    End Function
+
+    ''' <summary>The program's start: the splash finds no licence, opens Frm_Licenca, and Cancel ends it.</summary>
+    <Fact>
+    Public Sub Inicio_SemLicencaAbreFrmLicencaECancelarEncerra()
+        Dim Programa = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppContext.BaseDirectory, "ObmeFen.exe") & """") With {
+                                     .WorkingDirectory = Pasta, .UseShellExecute = False})
+        Try
+            Dim Janela As String = ""
+            Assert.True(Esperar(Function()
+                                    Janela = Xdotool("search --name ""^Licen.+a do ObmeFen$""")
+                                    Return Janela <> ""
+                                End Function, 60))
+            Esperar(Function() False, 2)
+            Xdotool("mousemove --window " & Janela & " 383 71 click 1")
+            Assert.True(Programa.WaitForExit(20000))
+        Finally
+            If Not Programa.HasExited Then Programa.Kill()
+        End Try
+    End Sub
+
 End Class
