@@ -128,7 +128,8 @@ Public Module Modulo_Atualizacao
             Await AtualizarModuloAsync(ModuloSelecionado, Progresso)
         End If
 
-        Dim CaminhoExe As String = Path.Combine(PastaModulos, ModuloSelecionado.Codigo, ModuloSelecionado.Exe)
+        ' CAMINHO COMPLETO: COM A PASTA DO MÓDULO COMO WORKINGDIRECTORY, UM CAMINHO RELATIVO SERIA LIDO A PARTIR DELA
+        Dim CaminhoExe As String = Path.GetFullPath(Path.Combine(PastaModulos, ModuloSelecionado.Codigo, ModuloSelecionado.Exe))
 
         Dim Psi As New ProcessStartInfo With {
             .FileName = CaminhoExe,

@@ -21,6 +21,10 @@ Public MustInherit Class Apoio
     Protected Sub New()
         Directory.CreateDirectory(Pasta)
         Environment.CurrentDirectory = Pasta
+        ' Mono turns the backslashes of a program's path and folder into slashes: C:/EvviTro is C:\EvviTro.
+        Directory.CreateDirectory("C:\EvviTro")
+        Directory.CreateDirectory("C:")
+        Process.Start("ln", "-s ""../C:\EvviTro"" C:/EvviTro").WaitForExit()
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         LimparRegistro()
         Modulo_Sessao.Limpar()
