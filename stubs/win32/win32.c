@@ -14,11 +14,12 @@ typedef struct {
     uint32_t dwTime;
 } LASTINPUTINFO;
 
-/* Environment.TickCount under Mono: milliseconds of CLOCK_MONOTONIC. */
+/* Environment.TickCount under Mono counts the milliseconds of CLOCK_MONOTONIC; the coarse reading of
+ * that clock is never ahead of it, so the input tick is never later than the caller's TickCount. */
 static uint32_t tick_count(void)
 {
     struct timespec t;
-    clock_gettime(CLOCK_MONOTONIC, &t);
+    clock_gettime(CLOCK_MONOTONIC_COARSE, &t);
     return (uint32_t)((uint64_t)t.tv_sec * 1000u + (uint64_t)t.tv_nsec / 1000000u);
 }
 
