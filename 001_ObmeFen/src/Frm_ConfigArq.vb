@@ -292,12 +292,12 @@ Public Class Frm_ConfigArq
                     Me.CK_IN_API.Checked = (Not IsDBNull(sqlReader("IN_ConfAPI")) AndAlso CBool(sqlReader("IN_ConfAPI")))
 
                     ' — Itens arquivo API
+                    Me.TXT_DS_URL.Text = If(IsDBNull(sqlReader("DS_URLAPI")), "", sqlReader("DS_URLAPI").ToString())
+                    Me.TXT_NR_TOKEN.Text = If(IsDBNull(sqlReader("DS_TokenAPI")), "", sqlReader("DS_TokenAPI").ToString())
+
                     If Me.CK_IN_API.Checked AndAlso Not String.IsNullOrWhiteSpace(Me.TXT_DS_URL.Text) Then
                         Await Me.CarregarPastaAPI()
                     End If
-
-                    Me.TXT_DS_URL.Text = If(IsDBNull(sqlReader("DS_URLAPI")), "", sqlReader("DS_URLAPI").ToString())
-                    Me.TXT_NR_TOKEN.Text = If(IsDBNull(sqlReader("DS_TokenAPI")), "", sqlReader("DS_TokenAPI").ToString())
 
                     ' — Itens pasta local
                     Me.CK_IN_PastaLocal.Checked = (Not IsDBNull(sqlReader("IN_ConfPastaLocal")) AndAlso CBool(sqlReader("IN_ConfPastaLocal")))

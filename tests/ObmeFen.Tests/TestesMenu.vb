@@ -178,6 +178,7 @@ Public Class TestesMenu
     <Fact>
     Public Sub ConfigArq_GravaAPastaLocal()
         Entrar(1, "Ana Diretora")
+        Executar(CONFIG_INICIAL)
         Using Caixas As New Mensagens, Tela As New Frm_ConfigArq
             Tela.Show()
             Assert.True(Esperar(Function() Tela.TSS_Status.Text = "CONFIGURAÇÕES CARREGADAS."), Tela.TSS_Status.Text)
@@ -190,6 +191,52 @@ Public Class TestesMenu
             Tela.BTN_Gravar.PerformClick()
             Assert.True(Esperar(Function() Caixas.Textos.Contains("CONFIGURAÇÕES GRAVADAS COM SUCESSO.")), String.Join("|", Caixas.Textos))
             Assert.Equal((Pasta, 1), (CStr(Consultar("SELECT DS_PastaRaiz FROM GA_Config")), CInt(Consultar("SELECT IN_MovArquivo FROM GA_Config"))))
+        End Using
+    End Sub
+
+    ''' <summary>The file API's stand-in (stubs/arquivos-api), as tests/run starts it.</summary>
+    Private Const API As String = "http://127.0.0.1:5080"
+    Private Const TOKEN As String = "token-de-teste"
+    Private Const CONFIG_INICIAL As String = "UPDATE GA_Config SET IN_ConfAPI = 0, DS_URLAPI = NULL, DS_TokenAPI = NULL, IN_ConfPastaLocal = 0, DS_PastaRaiz = '', IN_MovArquivo = 0"
+
+    <Fact>
+    Public Sub ConfigArq_TestaAApiGravaELeDeVoltaAPastaRaiz()
+        Entrar(1, "Ana Diretora")
+        Executar(CONFIG_INICIAL)
+        Dim Raiz = Path.Combine(Pasta, "arquivos")
+        Directory.CreateDirectory(Raiz)
+        Using Caixas As New Mensagens, Tela As New Frm_ConfigArq
+            Tela.Show()
+            Assert.True(Esperar(Function() Tela.TSS_Status.Text = "CONFIGURAÇÕES CARREGADAS."), Tela.TSS_Status.Text)
+            Tela.TabControl1.SelectedTab = Tela.TabPage3
+            Tela.CK_IN_API.Checked = True
+            Tela.TXT_DS_URL.Text = API
+            Tela.TXT_NR_TOKEN.Text = "errado"
+            Tela.BTN_Test_API.PerformClick()
+            Assert.True(Esperar(Function() Tela.Label21.Text = "Status: FALHOU"))
+            Assert.Equal("ERRO AO CONECTAR NA API: ""TOKEN INVÁLIDO OU AUSENTE.""", Tela.TSS_Status.Text)
+
+            Tela.TXT_NR_TOKEN.Text = TOKEN
+            Tela.BTN_Test_API.PerformClick()
+            Assert.True(Esperar(Function() Tela.Label21.Text = "Status: CONECTADO"))
+            Assert.True(Tela.TXT_DS_PastaRaiz.Visible)
+
+            Tela.TXT_DS_PastaRaiz.Text = Path.Combine(Raiz, "nao-existe")
+            Tela.BTN_Test_PastaAPI.PerformClick()
+            Assert.True(Esperar(Function() Tela.TSS_Status.Text.StartsWith("ERRO AO TESTAR A PASTA DA API: A PASTA ")))
+            Tela.TXT_DS_PastaRaiz.Text = Raiz
+            Tela.BTN_Test_PastaAPI.PerformClick()
+            Assert.True(Esperar(Function() Tela.TSS_Status.Text = "PASTA DA API TESTADA COM SUCESSO."))
+
+            Tela.BTN_Gravar.PerformClick()
+            Assert.True(Esperar(Function() Caixas.Textos.Contains("CONFIGURAÇÕES GRAVADAS COM SUCESSO.")), String.Join("|", Caixas.Textos))
+        End Using
+
+        ' Ao abrir de novo, a pasta raiz vem da API
+        Using Tela As New Frm_ConfigArq
+            Tela.Show()
+            Assert.True(Esperar(Function() Tela.TSS_Status.Text = "CONFIGURAÇÕES CARREGADAS."), Tela.TSS_Status.Text)
+            Assert.Equal((True, API, Raiz), (Tela.CK_IN_API.Checked, Tela.TXT_DS_URL.Text, Tela.TXT_DS_PastaRaiz.Text))
         End Using
     End Sub
 
