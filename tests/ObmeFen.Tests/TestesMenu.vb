@@ -49,27 +49,34 @@ Public Class TestesMenu
     End Sub
 
     <Fact>
-    Public Sub Lembrete_NovoEditaExcluiEDataRuim()
+    Public Sub Lembrete_NovoPeloF3EditaExcluiEDataRuim()
+        Preparar()
         Entrar(1, "Ana Diretora")
-        Dim Novo As Integer
-        Using Tela As New Frm_Lembrete With {.VR_ID_Lembrete = 0}
-            Tela.Show()
-            Assert.True(Tela.RB_Todos.Enabled AndAlso Tela.RB_Usuario.Enabled)
-            Assert.Equal(3, Tela.CB_Empresa.Items.Count)
-            Tela.TXT_DS_Lembrete.Text = "LIGAR PARA O CLIENTE"
-            Tela.CB_Empresa.SelectedValue = 2
-            Tela.MSK_Data.Text = "31/02/2030"
-            Tela.BTN_Gravar.PerformClick()
-            Assert.Equal("ERRO: DATA OU HORA INVÁLIDA...", Tela.TXT_Status.Text)
+        Using Menu As New Frm_Menu, Caixas As New Mensagens
+            Menu.Show()
+            Dim DataRuim As String = "", Opcoes As (Boolean, Integer)
+            Caixas.Tratar = Sub(Aberto)
+                                Dim Tela = TryCast(Aberto, Frm_Lembrete)
+                                If Tela Is Nothing OrElse Not Tela.Visible OrElse Tela.TXT_DS_Lembrete.Text <> "" Then Return
+                                Opcoes = (Tela.RB_Todos.Enabled AndAlso Tela.RB_Usuario.Enabled, Tela.CB_Empresa.Items.Count)
+                                Tela.TXT_DS_Lembrete.Text = "LIGAR PARA O CLIENTE"
+                                Tela.CB_Empresa.SelectedValue = 2
+                                Tela.MSK_Data.Text = "31/02/2030"
+                                Tela.BTN_Gravar.PerformClick()
+                                DataRuim = Tela.TXT_Status.Text
 
-            Tela.MSK_Data.Text = "28/02/2030"
-            Tela.MSK_Hora.Text = "09:30"
-            Tela.RB_Usuario.Checked = True
-            Tela.CB_Usuario.SelectedValue = 4
-            Tela.BTN_Gravar.PerformClick()
-            Assert.Equal(("LEMBRETE GRAVADO.", DialogResult.OK), (Tela.TXT_Status.Text, Tela.DialogResult))
-            Novo = CInt(Consultar("SELECT MAX(ID_Lembrete) FROM GC_Lembretes"))
+                                Tela.MSK_Data.Text = "28/02/2030"
+                                Tela.MSK_Hora.Text = "09:30"
+                                Tela.RB_Usuario.Checked = True
+                                Tela.CB_Usuario.SelectedValue = 4
+                                Tela.BTN_Gravar.PerformClick()
+                            End Sub
+            Privado(Menu, "Frm_Menu_KeyDown", Menu, New KeyEventArgs(Keys.F3))
+            Assert.Equal((True, 3), Opcoes)
+            Assert.Equal("ERRO: DATA OU HORA INVÁLIDA...", DataRuim)
+            Assert.Equal("LEMBRETE GRAVADO.", Menu.TXT_Status.Text)
         End Using
+        Dim Novo = CInt(Consultar("SELECT MAX(ID_Lembrete) FROM GC_Lembretes"))
         Assert.Equal(#2030-02-28 09:30#, CDate(Consultar("SELECT DT_Lembrete FROM GC_Lembretes WHERE ID_Lembrete = " & Novo)))
 
         Using Caixas As New Mensagens, Tela As New Frm_Lembrete With {.VR_ID_Lembrete = Novo}
