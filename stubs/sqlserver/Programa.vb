@@ -308,8 +308,8 @@ Public Class Sessao
                 For I As Integer = 0 To Parametros.Count - 1
                     Dim P = Parametros(I)
                     If Not P.Saida Then Continue For
-                    Dim Nome_ As String = P.Nome.TrimStart("@"c)
-                    Dim Coluna = Enumerable.Range(0, R.FieldCount).Where(Function(C) R.GetName(C).Equals(Nome_, StringComparison.OrdinalIgnoreCase)).DefaultIfEmpty(-1).First()
+                    Dim NomeParametro As String = P.Nome.TrimStart("@"c)
+                    Dim Coluna = Enumerable.Range(0, R.FieldCount).Where(Function(C) R.GetName(C).Equals(NomeParametro, StringComparison.OrdinalIgnoreCase)).DefaultIfEmpty(-1).First()
                     Dim Valor As Object = If(Coluna < 0, DBNull.Value, R.GetValue(Coluna))
                     E.Byte1(&HAC) : E.UInt16(I) : E.BVarchar(P.Nome) : E.Byte1(1) : E.Int32(0) : E.UInt16(0)
                     P.Tipo.Escrever(E)
