@@ -128,6 +128,7 @@ Public Class TestesAtualizacao
             Assert.True(Esperar(Function() Process.GetProcessesByName("A3Suprimentos").Length > 0))
             Menu.JanelaToolStripMenuItem.ShowDropDown()
             Assert.Equal({"GS: Gestor de Suprimentos"}, Menu.JanelaToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem).Select(Function(I) I.Text))
+            Menu.JanelaToolStripMenuItem.HideDropDown()
         End Using
     End Sub
 

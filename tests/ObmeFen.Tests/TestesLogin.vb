@@ -39,6 +39,7 @@ Public Class TestesLogin
     ''' <summary>From the splash's screen on: CPF and legacy password, workstation, menu; leaving marks it inactive.</summary>
     <Fact>
     Public Sub Login_PedeAMaquinaAbreOMenuEAoSairDesativa()
+        Executar("DELETE FROM GC_UsuarioSenha WHERE ID_Usuario = 1")   ' só a senha antiga
         Preparar()
         Entrar(0, "")
         VR_GB_DS_ConexaoBD = Nothing
@@ -75,6 +76,7 @@ Public Class TestesLogin
 
     <Fact>
     Public Sub Entrar_CpfSenhaErradaInativoEBloqueioPorTentativas()
+        Executar("DELETE FROM GC_UsuarioSenha WHERE ID_Usuario = 4")   ' só a senha antiga
         Assert.Equal("DIGITE O CPF COMPLETO (11 DÍGITOS)...", Cls_LoginSeguro.Entrar(CONEXAO, "987.654.321", "operador1").Erro)
         Assert.Equal(Cls_LoginSeguro.MSG_NAO_CONFERE, Cls_LoginSeguro.Entrar(CONEXAO, "123.456.789-09", "inativa1").Erro)
 
@@ -104,15 +106,15 @@ Public Class TestesLogin
     End Sub
 
     <Fact>
-    Public Sub TrocarEDefinirSenha()
+    Public Sub DefinirETrocarSenha()
+        Assert.Equal("", Cls_LoginSeguro.DefinirSenha(CONEXAO, 2, "inicial12"))
+        Assert.True(Cls_LoginSeguro.Entrar(CONEXAO, "52998224725", "inicial12").Ok)
+
         Assert.Equal("A SENHA ATUAL NÃO CONFERE...", Cls_LoginSeguro.TrocarSenha(CONEXAO, 2, "errada", "novinha1"))
-        Assert.Equal("A SENHA NOVA PRECISA TER PELO MENOS 8 CARACTERES...", Cls_LoginSeguro.TrocarSenha(CONEXAO, 2, "gerente2024", "curta"))
-        Assert.Equal("", Cls_LoginSeguro.TrocarSenha(CONEXAO, 2, "gerente2024", "novinha1"))
+        Assert.Equal("A SENHA NOVA PRECISA TER PELO MENOS 8 CARACTERES...", Cls_LoginSeguro.TrocarSenha(CONEXAO, 2, "inicial12", "curta"))
+        Assert.Equal("", Cls_LoginSeguro.TrocarSenha(CONEXAO, 2, "inicial12", "novinha1"))
         Assert.Equal("novinha1", Consultar("SELECT DS_Senha FROM GC_Usuarios WHERE ID_Usuario = 2"))
         Assert.True(Cls_LoginSeguro.Entrar(CONEXAO, "52998224725", "novinha1").Ok)
-
-        Assert.Equal("", Cls_LoginSeguro.DefinirSenha(CONEXAO, 2, "gerente24"))
-        Assert.True(Cls_LoginSeguro.Entrar(CONEXAO, "52998224725", "gerente24").Ok)
     End Sub
 
     <Fact>
