@@ -34,8 +34,12 @@ Public MustInherit Class Apoio
         For Each Aberto In Application.OpenForms.Cast(Of Form)().ToList()
             Aberto.Dispose()
         Next
-        For Each Modulo In Process.GetProcesses().Where(Function(P) P.ProcessName.StartsWith("A3"))
-            Try : Modulo.Kill() : Catch : End Try
+        For Each Modulo In Process.GetProcesses()
+            ' A process may end while the list is read.
+            Try
+                If Modulo.ProcessName.StartsWith("A3") Then Modulo.Kill()
+            Catch
+            End Try
         Next
         LimparRegistro()
         Environment.CurrentDirectory = PastaAnterior
