@@ -13,17 +13,6 @@ Public Module Sessao
                                      .VR_DS_Modulos = Modulos.Split(","c).ToList()}
     End Function
 
-    ''' <summary>Pumps the message loop until the condition holds or the time runs out.</summary>
-    Public Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 30) As Boolean
-        Dim Limite = Date.Now.AddSeconds(Segundos)
-        Do Until Condicao()
-            If Date.Now > Limite Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return True
-    End Function
-
     ''' <summary>Calls a private method of a form, as the form itself does.</summary>
     Public Function Privado(Objeto As Object, Metodo As String, ParamArray Argumentos() As Object) As Object
         Return Objeto.GetType().GetMethod(Metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Objeto, Argumentos)

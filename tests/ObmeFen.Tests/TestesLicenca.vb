@@ -73,14 +73,6 @@ Public Class TestesLicenca
         End Using
     End Sub
 
-    Private Shared Function Xdotool(Argumentos As String) As String
-        Using P = Process.Start(New ProcessStartInfo("xdotool", Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Saida = P.StandardOutput.ReadToEnd()
-            P.WaitForExit()
-            Return Saida.Trim()
-        End Using
-    End Function
-
     ''' <summary>The program's start: the splash finds no licence, opens Frm_Licenca, and Cancel ends it.</summary>
     <Fact>
     Public Sub Inicio_SemLicencaAbreFrmLicencaECancelarEncerra()
@@ -89,11 +81,11 @@ Public Class TestesLicenca
         Try
             Dim Janela As String = ""
             Assert.True(Esperar(Function()
-                                    Janela = Xdotool("search --name ""^Licen.+a do ObmeFen$""")
+                                    Janela = Rodar("xdotool", "search --name ""^Licen.+a do ObmeFen$""")
                                     Return Janela <> ""
                                 End Function, 60))
             Esperar(Function() False, 2)
-            Xdotool("mousemove --window " & Janela & " 383 71 click 1")
+            Rodar("xdotool", "mousemove --window " & Janela & " 383 71 click 1")
             Assert.True(Programa.WaitForExit(20000))
         Finally
             If Not Programa.HasExited Then Programa.Kill()

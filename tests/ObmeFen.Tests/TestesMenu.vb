@@ -42,7 +42,7 @@ Public Class TestesMenu
         Entrar(1, "Ana Diretora")
         Using Menu As New Frm_Menu
             Menu.Show()
-            Process.Start(New ProcessStartInfo("xdotool", "mousemove_relative 1 1") With {.UseShellExecute = False}).WaitForExit()
+            Rodar("xdotool", "mousemove_relative 1 1")
             Privado(Menu, "MostrarInatividade")
             Assert.Equal("Em uso", Menu.lblInatividade.Text)
         End Using

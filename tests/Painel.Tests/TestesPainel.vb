@@ -68,16 +68,6 @@ Public Class TestesPainel
         End Using
     End Sub
 
-    Private Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 30) As Boolean
-        Dim Limite = Date.Now.AddSeconds(Segundos)
-        Do Until Condicao()
-            If Date.Now > Limite Then Return False
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return True
-    End Function
-
     <Fact>
     Public Sub ConfigTela_ListaOsPaineisEGravaOQueRecebe()
         Using Tela As New Frm_Config
@@ -151,14 +141,6 @@ Public Class TestesPainel
             Tela.VR_IN_Atualizou = True
         End Using
     End Sub
-
-    Private Shared Function Rodar(Programa As String, Argumentos As String) As String
-        Using P = Process.Start(New ProcessStartInfo(Programa, Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim Saida = P.StandardOutput.ReadToEnd()
-            P.WaitForExit()
-            Return Saida.Trim()
-        End Using
-    End Function
 
     ''' <summary>
     ''' Painel's start with a newer version on the update server: the splash replaces the exe, Reabrir starts
