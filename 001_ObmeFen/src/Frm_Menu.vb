@@ -2020,7 +2020,7 @@ Public Class Frm_Menu
             ' Cancel, Esc or closing the box returns False without a message.
             If VR_FRM.ShowDialog(Me) <> DialogResult.OK Then Return False
 
-            If GerarHashSenha(VR_TXT.Text) = "SHA256_DA_SENHA_ADMINISTRATIVA" Then
+            If GerarHashSenha(VR_TXT.Text) = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235" Then
 
                 Return True
 

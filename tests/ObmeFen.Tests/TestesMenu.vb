@@ -49,6 +49,35 @@ Public Class TestesMenu
     End Sub
 
     <Fact>
+    Public Sub Menu_SenhaAdministrativaErradaOuCanceladaNegaOAcesso()
+        Preparar()
+        Entrar(1, "Ana Diretora")
+        Using Menu As New Frm_Menu, Caixas As New Mensagens
+            Menu.Show()
+            Dim Digitada As String = "senha errada"
+            Caixas.Tratar = Sub(Aberto)
+                                If Aberto.Text <> "Acesso Administrativo" OrElse Not Aberto.Visible OrElse Aberto.DialogResult <> DialogResult.None Then Return
+                                If Digitada Is Nothing Then
+                                    Aberto.CancelButton.PerformClick()
+                                Else
+                                    Aberto.Controls.OfType(Of TextBox).Single().Text = Digitada
+                                    Aberto.AcceptButton.PerformClick()
+                                End If
+                            End Sub
+            Privado(Menu, "Frm_Menu_KeyDown", Menu, New KeyEventArgs(Keys.F6))
+            For Each Item In {Menu.MI_Atualizacoes, Menu.MI_ConfigArquivo, Menu.MI_ConfigBanco}
+                Item.PerformClick()
+            Next
+            Assert.Equal(Enumerable.Repeat({"SENHA ADMINISTRATIVA INCORRETA.", "ACESSO NEGADO"}, 4).SelectMany(Function(Par) Par), Caixas.Textos)
+
+            Digitada = Nothing
+            Caixas.Textos.Clear()
+            Menu.MI_InstalarModulos.PerformClick()
+            Assert.Equal({"ACESSO NEGADO"}, Caixas.Textos)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Lembrete_NovoPeloF3EditaExcluiEDataRuim()
         Preparar()
         Entrar(1, "Ana Diretora")
