@@ -141,10 +141,10 @@ Public Class Sessao
 
     Private Shared Function Campo(Dados As Leitor, Posicao As Integer, Optional Senha As Boolean = False) As String
         Dados.Posicao = Posicao
-        Dim Inicio As Integer = Dados.UInt16()
-        Dim N As Integer = Dados.UInt16()
+        Dim Inicio As Integer = Dados.ReadUInt16()
+        Dim N As Integer = Dados.ReadUInt16()
         Dados.Posicao = Inicio
-        Dim B = Dados.Bytes(N * 2)
+        Dim B = Dados.ReadBytes(N * 2)
         If Senha Then
             For I As Integer = 0 To B.Length - 1
                 Dim X As Integer = B(I) Xor &HA5
@@ -157,7 +157,7 @@ Public Class Sessao
     ''' <summary>LOGIN7: the user, password and database must open a PostgreSQL connection.</summary>
     Private Function Login(L As Leitor) As Boolean
         L.Posicao = 8
-        Dim Pacote As Integer = L.Int32()
+        Dim Pacote As Integer = L.ReadInt32()
         Dim Usuario = Campo(L, 40), Senha = Campo(L, 44, True), Banco = Campo(L, 68)
 
         Dim E As New Escritor
@@ -199,7 +199,7 @@ Public Class Sessao
     ' ===== REQUESTS ===================================================================
 
     Private Shared Sub PularCabecalhos(L As Leitor)
-        Dim Total As Integer = L.Int32()
+        Dim Total As Integer = L.ReadInt32()
         L.Posicao = Total
     End Sub
 
@@ -229,16 +229,16 @@ Public Class Sessao
     ''' <summary>RPC: sp_executesql (procedure 10) or a stored procedure by name.</summary>
     Private Sub Rpc(L As Leitor)
         PularCabecalhos(L)
-        Dim TamanhoNome As Integer = L.UInt16()
+        Dim TamanhoNome As Integer = L.ReadUInt16()
         Dim Procedimento As String = ""
         Dim Id As Integer = 0
-        If TamanhoNome = &HFFFF Then Id = L.UInt16() Else Procedimento = L.Texto(TamanhoNome)
-        L.UInt16() ' option flags
+        If TamanhoNome = &HFFFF Then Id = L.ReadUInt16() Else Procedimento = L.Texto(TamanhoNome)
+        L.ReadUInt16() ' option flags
 
         Dim Parametros As New List(Of Parametro)
         While Not L.Fim
-            Dim P As New Parametro With {.Nome = L.Texto(L.Byte1())}
-            P.Saida = (L.Byte1() And 1) = 1
+            Dim P As New Parametro With {.Nome = L.Texto(L.ReadByte())}
+            P.Saida = (L.ReadByte() And 1) = 1
             P.Tipo = TipoTds.Ler(L)
             P.Valor = P.Tipo.LerValor(L)
             Parametros.Add(P)

@@ -35,23 +35,23 @@ Public Class TipoTds
     End Property
 
     Public Shared Function Ler(L As Leitor) As TipoTds
-        Dim T As New TipoTds With {.Codigo = L.Byte1()}
+        Dim T As New TipoTds With {.Codigo = L.ReadByte()}
         Select Case T.Codigo
             Case INTN, BITN, FLTN, MONEYN, DATETIMN, GUID
-                T.Tamanho = L.Byte1()
+                T.Tamanho = L.ReadByte()
             Case DECIMALN, NUMERICN
-                T.Tamanho = L.Byte1() : T.Precisao = L.Byte1() : T.Escala = L.Byte1()
+                T.Tamanho = L.ReadByte() : T.Precisao = L.ReadByte() : T.Escala = L.ReadByte()
             Case DATEN
                 T.Tamanho = 3
             Case TIMEN, DATETIME2N, DATETIMEOFFSETN
-                T.Escala = L.Byte1()
+                T.Escala = L.ReadByte()
             Case BIGVARCHR, BIGCHAR, NVARCHAR, NCHAR
-                T.Tamanho = L.UInt16() : T.Colacao = L.Bytes(5)
+                T.Tamanho = L.ReadUInt16() : T.Colacao = L.ReadBytes(5)
             Case BIGVARBIN, BIGBINARY
-                T.Tamanho = L.UInt16()
+                T.Tamanho = L.ReadUInt16()
             Case TEXTTYPE, NTEXT, IMAGEM
-                T.Tamanho = L.Int32()
-                If T.Codigo <> IMAGEM Then T.Colacao = L.Bytes(5)
+                T.Tamanho = L.ReadInt32()
+                If T.Codigo <> IMAGEM Then T.Colacao = L.ReadBytes(5)
             Case &H30, &H32 : T.Tamanho = 1     ' INT1, BIT
             Case &H34 : T.Tamanho = 2           ' INT2
             Case &H38, &H3A, &H3B : T.Tamanho = 4 ' INT4, DATETIM4, FLT4
@@ -79,23 +79,23 @@ Public Class TipoTds
     Public Function LerValor(L As Leitor) As Object
         Select Case Codigo
             Case INTN, BITN, FLTN, MONEYN, DATETIMN, GUID, DECIMALN, NUMERICN, DATEN, TIMEN, DATETIME2N, DATETIMEOFFSETN
-                Dim N As Integer = L.Byte1()
+                Dim N As Integer = L.ReadByte()
                 If N = 0 Then Return DBNull.Value
                 Return Valor(L, N)
             Case &H30, &H32, &H34, &H38, &H3A, &H3B, &H7F, &H3D, &H3E, &H3C
                 Return Valor(L, Tamanho)
             Case TEXTTYPE, NTEXT, IMAGEM
-                Dim N As Integer = L.Int32()
+                Dim N As Integer = L.ReadInt32()
                 If N = -1 Then Return DBNull.Value
-                Return Texto(L.Bytes(N))
+                Return Texto(L.ReadBytes(N))
             Case Else
                 Dim Dados As Byte()
                 If EhPlp Then
                     Dados = L.Plp()
                 Else
-                    Dim N As Integer = L.UInt16()
+                    Dim N As Integer = L.ReadUInt16()
                     If N = &HFFFF Then Return DBNull.Value
-                    Dados = L.Bytes(N)
+                    Dados = L.ReadBytes(N)
                 End If
                 If Dados Is Nothing Then Return DBNull.Value
                 Return Texto(Dados)
@@ -114,35 +114,35 @@ Public Class TipoTds
         Select Case Codigo
             Case INTN, &H30, &H34, &H38, &H7F
                 Select Case N
-                    Case 1 : Return CInt(L.Byte1())
-                    Case 2 : Return CInt(L.Int16())
-                    Case 4 : Return L.Int32()
-                    Case Else : Return L.Int64()
+                    Case 1 : Return CInt(L.ReadByte())
+                    Case 2 : Return CInt(L.ReadInt16())
+                    Case 4 : Return L.ReadInt32()
+                    Case Else : Return L.ReadInt64()
                 End Select
-            Case BITN, &H32 : Return L.Byte1() <> 0
-            Case FLTN, &H3B, &H3E : Return If(N = 4, CDbl(L.Single1()), L.Double1())
+            Case BITN, &H32 : Return L.ReadByte() <> 0
+            Case FLTN, &H3B, &H3E : Return If(N = 4, CDbl(L.ReadSingle()), L.ReadDouble())
             Case MONEYN, &H3C
-                If N = 4 Then Return L.Int32() / 10000D
-                Dim Alto As Long = L.Int32()
-                Return ((Alto << 32) Or CLng(CUInt(L.Int32()))) / 10000D
+                If N = 4 Then Return L.ReadInt32() / 10000D
+                Dim Alto As Long = L.ReadInt32()
+                Return ((Alto << 32) Or CLng(CUInt(L.ReadInt32()))) / 10000D
             Case DATETIMN, &H3D, &H3A
-                If N = 4 Then Return #1/1/1900#.AddDays(L.UInt16()).AddMinutes(L.UInt16())
-                Dim Dias As Integer = L.Int32()
-                Return #1/1/1900#.AddDays(Dias).AddMilliseconds(Math.Round(CUInt(L.Int32()) / 0.3))
-            Case GUID : Return New Guid(L.Bytes(16))
+                If N = 4 Then Return #1/1/1900#.AddDays(L.ReadUInt16()).AddMinutes(L.ReadUInt16())
+                Dim Dias As Integer = L.ReadInt32()
+                Return #1/1/1900#.AddDays(Dias).AddMilliseconds(Math.Round(CUInt(L.ReadInt32()) / 0.3))
+            Case GUID : Return New Guid(L.ReadBytes(16))
             Case DECIMALN, NUMERICN
-                Dim Positivo As Boolean = L.Byte1() = 1
-                Dim Inteiro As New System.Numerics.BigInteger(L.Bytes(N - 1).Concat({CByte(0)}).ToArray())
+                Dim Positivo As Boolean = L.ReadByte() = 1
+                Dim Inteiro As New System.Numerics.BigInteger(L.ReadBytes(N - 1).Concat({CByte(0)}).ToArray())
                 Dim D As Decimal = CDec(Inteiro) / CDec(Math.Pow(10, Escala))
                 Return If(Positivo, D, -D)
-            Case DATEN : Return Data(L.Bytes(3))
+            Case DATEN : Return Data(L.ReadBytes(3))
             Case Else ' TIMEN, DATETIME2N, DATETIMEOFFSETN
                 Dim TamHora As Integer = If(Escala <= 2, 3, If(Escala <= 4, 4, 5))
-                Dim Hora = L.Bytes(TamHora).Concat(New Byte(7 - TamHora) {}).ToArray()
+                Dim Hora = L.ReadBytes(TamHora).Concat(New Byte(7 - TamHora) {}).ToArray()
                 Dim Tempo = TimeSpan.FromTicks(BitConverter.ToInt64(Hora, 0) * CLng(Math.Pow(10, 7 - Escala)))
                 If Codigo = TIMEN Then Return Tempo
-                Dim Resultado As Date = Data(L.Bytes(3)).Add(Tempo)
-                If Codigo = DATETIMEOFFSETN Then Resultado = Resultado.AddMinutes(L.Int16())
+                Dim Resultado As Date = Data(L.ReadBytes(3)).Add(Tempo)
+                If Codigo = DATETIMEOFFSETN Then Resultado = Resultado.AddMinutes(L.ReadInt16())
                 Return Resultado
         End Select
     End Function
@@ -230,74 +230,46 @@ Public Class TipoTds
 
 End Class
 
-''' <summary>Reads the little-endian fields of a TDS message.</summary>
+''' <summary>Reads the little-endian fields of a TDS message (BinaryReader), and its texts and PLP values.</summary>
 Public Class Leitor
-    Private ReadOnly Dados As Byte()
-    Public Posicao As Integer
+    Inherits BinaryReader
 
     Public Sub New(Dados As Byte())
-        Me.Dados = Dados
+        MyBase.New(New MemoryStream(Dados))
     End Sub
+
+    Public Property Posicao As Integer
+        Get
+            Return CInt(BaseStream.Position)
+        End Get
+        Set(Valor As Integer)
+            BaseStream.Position = Valor
+        End Set
+    End Property
 
     Public ReadOnly Property Fim As Boolean
         Get
-            Return Posicao >= Dados.Length
+            Return BaseStream.Position >= BaseStream.Length
         End Get
     End Property
 
     Public Function Resto() As Byte()
-        Return Bytes(Dados.Length - Posicao)
-    End Function
-
-    Public Function Byte1() As Byte
-        Posicao += 1
-        Return Dados(Posicao - 1)
-    End Function
-
-    Public Function Bytes(N As Integer) As Byte()
-        Dim B(N - 1) As Byte
-        Array.Copy(Dados, Posicao, B, 0, N)
-        Posicao += N
-        Return B
-    End Function
-
-    Public Function UInt16() As Integer
-        Return BitConverter.ToUInt16(Bytes(2), 0)
-    End Function
-
-    Public Function Int16() As Short
-        Return BitConverter.ToInt16(Bytes(2), 0)
-    End Function
-
-    Public Function Int32() As Integer
-        Return BitConverter.ToInt32(Bytes(4), 0)
-    End Function
-
-    Public Function Int64() As Long
-        Return BitConverter.ToInt64(Bytes(8), 0)
-    End Function
-
-    Public Function Single1() As Single
-        Return BitConverter.ToSingle(Bytes(4), 0)
-    End Function
-
-    Public Function Double1() As Double
-        Return BitConverter.ToDouble(Bytes(8), 0)
+        Return ReadBytes(CInt(BaseStream.Length - BaseStream.Position))
     End Function
 
     ''' <summary>UTF-16 text of N characters.</summary>
     Public Function Texto(N As Integer) As String
-        Return Encoding.Unicode.GetString(Bytes(N * 2))
+        Return Encoding.Unicode.GetString(ReadBytes(N * 2))
     End Function
 
     ''' <summary>A PLP value: total length, then chunks up to a zero chunk; Nothing for NULL.</summary>
     Public Function Plp() As Byte()
-        If Int64() = -1 Then Return Nothing
+        If ReadInt64() = -1 Then Return Nothing
         Dim Saida As New MemoryStream
         Do
-            Dim N As Integer = Int32()
+            Dim N As Integer = ReadInt32()
             If N = 0 Then Exit Do
-            Saida.Write(Bytes(N), 0, N)
+            Saida.Write(ReadBytes(N), 0, N)
         Loop
         Return Saida.ToArray()
     End Function
