@@ -158,6 +158,7 @@ Public Class Sessao
     Private Function Login(L As Leitor) As Boolean
         L.Posicao = 8
         Dim Pacote As Integer = L.ReadInt32()
+        Dim PacoteAceito As Boolean = Pacote >= 512 AndAlso Pacote <= 32767
         Dim Usuario = Campo(L, 40), Senha = Campo(L, 44, True), Banco = Campo(L, 68)
 
         Dim E As New Escritor
@@ -187,12 +188,11 @@ Public Class Sessao
         Ack.Byte1(1) : Ack.Bytes({&H74, 0, 0, 4}) : Ack.BVarchar("Microsoft SQL Server") : Ack.Bytes({15, 0, 7, 208})
         E.ComTamanho(&HAD, Ack)
 
-        If Pacote >= 512 AndAlso Pacote <= 32767 Then
-            E.EnvChange(4, Pacote.ToString(), TamanhoPacote.ToString())
-        End If
+        If PacoteAceito Then E.EnvChange(4, Pacote.ToString(), TamanhoPacote.ToString())
         E.Done(&HFD, 0, 0, 0)
+        ' The reply still goes out in packets of the old size
         Enviar(E)
-        If Pacote >= 512 AndAlso Pacote <= 32767 Then TamanhoPacote = Pacote
+        If PacoteAceito Then TamanhoPacote = Pacote
         Return True
     End Function
 
