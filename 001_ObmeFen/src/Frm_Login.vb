@@ -473,6 +473,7 @@ Public Class Frm_Login
             Using frm As New Frm_ConfServer()
                 frm.ShowDialog(Me)
             End Using
+            CarregarEmpresas()
 
         Else
             MessageBox.Show("ACESSO NEGADO")

@@ -48,32 +48,51 @@ Public Class TestesMenu
         End Using
     End Sub
 
+    ''' <summary>The password that the login's admin button compares as text (th7561) opens the login's and the menu's admin items.</summary>
     <Fact>
-    Public Sub Menu_SenhaAdministrativaErradaOuCanceladaNegaOAcesso()
+    Public Sub SenhaAdministrativa_AbreOsItensEErradaOuCanceladaNega()
         Preparar()
         Entrar(1, "Ana Diretora")
-        Using Menu As New Frm_Menu, Caixas As New Mensagens
+        Using Menu As New Frm_Menu, Login As New Frm_Login, Caixas As New Mensagens
             Menu.Show()
-            Dim Digitada As String = "senha errada"
+            Dim Digitada As String = "senha errada", Abertos As New List(Of String)
             Caixas.Tratar = Sub(Aberto)
-                                If Aberto.Text <> "Acesso Administrativo" OrElse Not Aberto.Visible OrElse Aberto.DialogResult <> DialogResult.None Then Return
-                                If Digitada Is Nothing Then
+                                If Not Aberto.Visible OrElse Not Aberto.Modal OrElse Aberto.DialogResult <> DialogResult.None Then Return
+                                If Aberto.Text <> "Acesso Administrativo" Then
+                                    Abertos.Add(Aberto.Name)
+                                    ' What the login's admin screen saves shows in the login's server list.
+                                    If Aberto.Owner Is Login Then Cfg_Servidores.LimparTodos()
+                                    Aberto.Close()
+                                ElseIf Digitada Is Nothing Then
                                     Aberto.CancelButton.PerformClick()
                                 Else
                                     Aberto.Controls.OfType(Of TextBox).Single().Text = Digitada
                                     Aberto.AcceptButton.PerformClick()
                                 End If
                             End Sub
-            Privado(Menu, "Frm_Menu_KeyDown", Menu, New KeyEventArgs(Keys.F6))
-            For Each Item In {Menu.MI_Atualizacoes, Menu.MI_ConfigArquivo, Menu.MI_ConfigBanco}
-                Item.PerformClick()
-            Next
+            Dim Itens = Sub()
+                            Privado(Menu, "Frm_Menu_KeyDown", Menu, New KeyEventArgs(Keys.F6))
+                            For Each Item In {Menu.MI_Atualizacoes, Menu.MI_ConfigArquivo, Menu.MI_ConfigBanco}
+                                Item.PerformClick()
+                            Next
+                        End Sub
+            Itens()
             Assert.Equal(Enumerable.Repeat({"SENHA ADMINISTRATIVA INCORRETA.", "ACESSO NEGADO"}, 4).SelectMany(Function(Par) Par), Caixas.Textos)
 
             Digitada = Nothing
             Caixas.Textos.Clear()
             Menu.MI_InstalarModulos.PerformClick()
             Assert.Equal({"ACESSO NEGADO"}, Caixas.Textos)
+            Assert.Empty(Abertos)
+
+            Digitada = "th7561"
+            Caixas.Textos.Clear()
+            Itens()
+            Login.Show()
+            Login.Button1.PerformClick()
+            Assert.Equal({"Frm_InstalarModulos", "Frm_Atualizacoes", "Frm_ConfigArq", "Frm_ConfServer", "Frm_ConfServer"}, Abertos)
+            Assert.Empty(Caixas.Textos)
+            Assert.Equal((0, "NENHUM SERVIDOR CONFIGURADO."), (Login.CB_Empresa.Items.Count, Login.TXT_Status.Text))
         End Using
     End Sub
 
