@@ -234,9 +234,9 @@ Public NotInheritable Class Cls_LoginSeguro
                 Return New Resultado With {.Erro = Falhou(VR_Conex, VR_ID)}
             End If
 
-            ' TROCA DE CAIXA SE FOR CONTA ANTIGA
+            ' TROCA DE CAIXA SE FOR CONTA ANTIGA (COM A SENHA GUARDADA, NÃO COM A VARIAÇÃO DE MAIÚSCULAS DIGITADA)
             If VR_ERA_Antiga Then
-                Proc(VR_Conex, "M"c, VR_ID, GerarHash(VR_DS_Senha))
+                Proc(VR_Conex, "M"c, VR_ID, GerarHash(VR_Antiga.TrimEnd()))
             End If
 
             ' ZERA OS ERROS DEPOIS DE ACERTAR

@@ -65,6 +65,9 @@ Public Class Frm_Atualizacoes
 
     End Sub
 
+    'Fonte da situação, criada uma vez só para todas as pinturas
+    Private VR_FonteNegrito As Font
+
     'Pinta a célula de situação conforme o status
     Private Sub DGV_Versoes_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DGV_Versoes.CellFormatting
         ' Header cells come with RowIndex -1. These status texts must match the ones written in
@@ -77,7 +80,8 @@ Public Class Frm_Atualizacoes
             ' Also covers "NÃO INSTALADO" and an empty value.
             Case Else : e.CellStyle.ForeColor = Color.FromArgb(110, 110, 120)
         End Select
-        e.CellStyle.Font = New Font(DGV_Versoes.Font, FontStyle.Bold)
+        If VR_FonteNegrito Is Nothing Then VR_FonteNegrito = New Font(DGV_Versoes.Font, FontStyle.Bold)
+        e.CellStyle.Font = VR_FonteNegrito
     End Sub
 
     Private Sub BTN_AtualizarTodos_Click(sender As Object, e As EventArgs) Handles BTN_AtualizarTodos.Click

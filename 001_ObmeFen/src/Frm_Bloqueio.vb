@@ -9,7 +9,7 @@ Public Class Frm_Bloqueio
     'OU AGUARDAR O TIMEOUT AUTOMÁTICO QUE ENCERRA A SESSÃO.
     '================================================================================
     'NOME FORMULÁRIO:   Frm_Bloqueio
-    'NOME TABELA(S):    GC_Usuarios (LEITURA)
+    'NOME TABELA(S):    GC_UsuarioSenha (LEITURA)
     '================================================================================
 
 #Region "Declarações p/ Uso Na Classe"
@@ -74,7 +74,7 @@ Public Class Frm_Bloqueio
 #Region "Funções Locais"
 
     '================================================================================
-    'OBJETIVO: VALIDA A SENHA DIGITADA CONTRA A TABELA GC_USUARIOS.
+    'OBJETIVO: VALIDA A SENHA DIGITADA CONTRA O HASH DA TABELA GC_USUARIOSENHA.
     'SÓ LIBERA O FORMULÁRIO SE O USUÁRIO E A SENHA BATEREM.
     Private Sub ValidarSenha()
 
@@ -88,18 +88,16 @@ Public Class Frm_Bloqueio
 
             Using ade_Conexao As New SqlConnection(Modulo_MenuPrincipal.VR_GB_DS_ConexaoBD)
 
-                Using SqlCmd As New SqlCommand("SELECT COUNT(*) FROM dbo.GC_Usuarios" & " " &
-                                       "WHERE ID_Usuario = @VR_Usuario" & " " &
-                                         "AND DS_Senha = @VR_Senha", ade_Conexao)
+                Using SqlCmd As New SqlCommand("SELECT DS_Hash FROM dbo.GC_UsuarioSenha" & " " &
+                                       "WHERE ID_Usuario = @VR_Usuario", ade_Conexao)
 
                     SqlCmd.Parameters.Add("@VR_Usuario", SqlDbType.Int).Value = Convert.ToInt32(Modulo_MenuPrincipal.VR_GB_ID_UserSis)
-                    SqlCmd.Parameters.Add("@VR_Senha", SqlDbType.VarChar, 100).Value = TXT_Senha.Text
 
                     ade_Conexao.Open()
 
-                    Dim linhas As Integer = Convert.ToInt32(SqlCmd.ExecuteScalar())
+                    Dim VR_Hash As String = Convert.ToString(SqlCmd.ExecuteScalar())
 
-                    If linhas = 0 Then
+                    If Not Cls_LoginSeguro.Confere(TXT_Senha.Text, VR_Hash) Then
                         Status("SENHA INVÁLIDA.")
                         TXT_Senha.Clear()
                         TXT_Senha.Focus()

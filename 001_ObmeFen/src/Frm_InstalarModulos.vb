@@ -349,7 +349,7 @@ Public Class Frm_InstalarModulos
 			End If
 
 			Using Cliente As New AsyncFtpClient(Host, UsuarioFTP, Senha, Porta)
-				Cliente.Config.EncryptionMode = FtpEncryptionMode.Auto
+				Cliente.Config.EncryptionMode = FtpEncryptionMode.Explicit
 
 				TSS_Status.Text = "CONECTANDO AO SERVIDOR..."
 				Await Cliente.Connect()

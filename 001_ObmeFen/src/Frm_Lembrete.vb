@@ -190,6 +190,8 @@ Public Class Frm_Lembrete
         Catch ex As Exception
             TXT_Status.Text = "ERRO: " & ex.Message
             Return False
+        Finally
+            CN.Close()
         End Try
     End Function
 

@@ -401,7 +401,7 @@ Public Class Frm_Login
 
         Dim senha As String = InputBox("Digite a senha para acesso", "Senha")
 
-        If String.Equals(senha, "th7561", StringComparison.OrdinalIgnoreCase) Then
+        If GerarHashSenha(senha) = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235" Then
 
             Using frm As New Frm_ConfServer()
                 frm.ShowDialog(Me)

@@ -2232,7 +2232,9 @@ Public Class Frm_Menu
 
     Private Sub Frm_Menu_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
         ' The timer starts here, so the first refresh comes 3 minutes after the form is shown;
-        ' Load has already filled the panel once.
+        ' Load has already filled the panel once. In components, the timer is disposed with the menu
+        ' when it closes, so it stops refreshing a form that is gone.
+        components.Add(TMR_KPI)
         TMR_KPI.Start()
     End Sub
 

@@ -51,7 +51,8 @@ Public Class Frm_Sobre
         End If
 
         If Modulos Is Nothing Then
-            Return String.Join(", ", Licenca.VR_DS_Modulos)
+            Dim VL_Codigos = Licenca.VR_DS_Modulos.Select(Function(VL_Codigo) VL_Codigo.Trim).Where(Function(VL_Codigo) VL_Codigo <> "")
+            Return If(VL_Codigos.Any(), String.Join(", ", VL_Codigos), "NENHUM")
         End If
 
         Dim Resultado As New List(Of String)

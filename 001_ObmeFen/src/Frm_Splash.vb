@@ -578,7 +578,7 @@ Public Class Frm_Splash
         Nothing,
         Nothing)
 
-            Cliente.Config.EncryptionMode = FluentFTP.FtpEncryptionMode.Auto
+            Cliente.Config.EncryptionMode = FluentFTP.FtpEncryptionMode.Explicit
 
             Try
                 AdicionarStatus("CONECTANDO AO SERVIDOR A3...")

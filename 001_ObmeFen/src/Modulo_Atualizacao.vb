@@ -324,7 +324,7 @@ Public Module Modulo_Atualizacao
                                       Senha,
                                       Porta)
 
-        Ftp.Config.EncryptionMode = FtpEncryptionMode.Auto
+        Ftp.Config.EncryptionMode = FtpEncryptionMode.Explicit
         Ftp.Config.DataConnectionType = FtpDataConnectionType.PASV
 
         ' O servidor FTP demora para conectar em algumas redes/VPNs.

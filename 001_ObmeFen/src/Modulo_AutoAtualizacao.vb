@@ -104,9 +104,9 @@ Public Module Modulo_AutoAtualizacao
 
                         File.Move(Destino, Destino & ".old")
 
-                        ArquivosBackupOld.Add(Destino)
-
                     End If
+
+                    ArquivosBackupOld.Add(Destino) 'TAMBÉM OS NOVOS, QUE O ROLLBACK SÓ EXCLUI
 
                     File.Copy(Arquivo, Destino)
 
@@ -132,7 +132,7 @@ Public Module Modulo_AutoAtualizacao
 
                         If File.Exists(VR_Caminho) Then File.Delete(VR_Caminho) 'EXCLUI O NOVO ARQUIVO, PQ HOUVE ERRO
 
-                        File.Move(VR_Caminho & ".old", VR_Caminho)
+                        If File.Exists(VR_Caminho & ".old") Then File.Move(VR_Caminho & ".old", VR_Caminho)
 
                     Catch : End Try
 

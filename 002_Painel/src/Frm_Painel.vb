@@ -133,9 +133,12 @@ Public Class Frm_Painel
         PNL_Grade.SuspendLayout()
 
         ' Disposing a child also removes it from PNL_Grade.Controls, so index 0 always holds the
-        ' next remaining card until the panel is empty.
+        ' next remaining card until the panel is empty. The fonts of a card's labels are not
+        ' disposed with them, so they are disposed after the card.
         While PNL_Grade.Controls.Count > 0
+            Dim VR_Fontes = PNL_Grade.Controls(0).Controls.OfType(Of Label)().Select(Function(VR_LBL) VR_LBL.Font).ToList()
             PNL_Grade.Controls(0).Dispose()
+            VR_Fontes.ForEach(Sub(VR_Fonte) VR_Fonte.Dispose())
         End While
 
         Dim VR_QT_Total As Integer = VR_Tabela.Rows.Count
@@ -227,7 +230,11 @@ Public Class Frm_Painel
         ' selo do status escrito, para quem é daltônico
         Dim VR_LBL_Status As New Label With {.Text = VR_TX_Status, .AutoSize = True, .ForeColor = VR_CO_Status,
             .Padding = New Padding(6, 3, 6, 3), .Font = New Font("Segoe UI", 18 * VR_Zoom, FontStyle.Bold, GraphicsUnit.Pixel)}
-        AddHandler VR_LBL_Status.Paint, Sub(s, e) e.Graphics.DrawRectangle(New Pen(VR_CO_Status, 2), 1, 1, VR_LBL_Status.Width - 2, VR_LBL_Status.Height - 2)
+        AddHandler VR_LBL_Status.Paint, Sub(s, e)
+                                            Using VR_Caneta As New Pen(VR_CO_Status, 2)
+                                                e.Graphics.DrawRectangle(VR_Caneta, 1, 1, VR_LBL_Status.Width - 2, VR_LBL_Status.Height - 2)
+                                            End Using
+                                        End Sub
         VR_Ret.Controls.Add(VR_LBL_Status)
         VR_LBL_Status.Location = New Point(VR_W - CInt(32 * VR_Zoom) - VR_LBL_Status.PreferredWidth, CInt(36 * VR_Zoom))
 

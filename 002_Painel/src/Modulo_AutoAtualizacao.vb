@@ -91,8 +91,8 @@ Public Module Modulo_AutoAtualizacao
                     If File.Exists(VR_Caminho) Then
                         If File.Exists(VR_Caminho & ".old") Then File.Delete(VR_Caminho & ".old")
                         File.Move(VR_Caminho, VR_Caminho & ".old")
-                        VR_Backups.Add(VR_Caminho)
                     End If
+                    VR_Backups.Add(VR_Caminho) ' também os novos, que a volta só apaga
 
                     File.Copy(VR_Origem, VR_Caminho)
                 Next
@@ -103,7 +103,7 @@ Public Module Modulo_AutoAtualizacao
                 For Each VR_Backup In VR_Backups
                     Try
                         If File.Exists(VR_Backup) Then File.Delete(VR_Backup)
-                        File.Move(VR_Backup & ".old", VR_Backup)
+                        If File.Exists(VR_Backup & ".old") Then File.Move(VR_Backup & ".old", VR_Backup)
                     Catch
                     End Try
                 Next

@@ -91,6 +91,8 @@ Public Class TestesLogin
         Dim Certo = Cls_LoginSeguro.Entrar(CONEXAO, "98765432100", "OPERADOR1")
         Assert.True(Certo.Ok, Certo.Erro)
         Assert.Equal("Diego Operador", Certo.NM_Usuario)
+        ' A senha guardada continua valendo depois que a variação de maiúsculas migrou a conta
+        Assert.True(Cls_LoginSeguro.Entrar(CONEXAO, "98765432100", "operador1").Ok)
     End Sub
 
     <Theory>

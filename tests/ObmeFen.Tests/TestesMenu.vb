@@ -168,7 +168,10 @@ Public Class TestesMenu
     <Fact>
     Public Sub Bloqueio_DesbloqueiaTrocaDeUsuarioEEncerraNoTempo()
         Preparar()
-        Entrar(1, "Ana Diretora")
+        Entrar(2, "Bruno Gerente")
+        ' Só o hash, como na fase dois: a cópia antiga da senha fica vazia
+        Assert.Equal("", Cls_LoginSeguro.DefinirSenha(CONEXAO, 2, "gerente24"))
+        Executar("UPDATE GC_Usuarios SET DS_Senha = NULL WHERE ID_Usuario = 2")
         Using Menu As New Frm_Menu, Caixas As New Mensagens
             Menu.Show()
             Dim Senha As String = "errada"
@@ -177,10 +180,10 @@ Public Class TestesMenu
                                 If Tela Is Nothing OrElse Not Tela.Visible OrElse Tela.TXT_Senha.Text <> "" Then Return
                                 Tela.TXT_Senha.Text = Senha
                                 Tela.BTN_Desbloquear.PerformClick()
-                                If Tela.TXT_Status.Text = "SENHA INVÁLIDA." Then Senha = "senha123"
+                                If Tela.TXT_Status.Text = "SENHA INVÁLIDA." Then Senha = "gerente24"
                             End Sub
             Privado(Menu, "AbrirBloqueio")
-            Assert.Equal("senha123", Senha)
+            Assert.Equal("gerente24", Senha)
             Assert.Equal("SISTEMA PRONTO.", Menu.TXT_Status.Text)
             Assert.True(Menu.TMR_Inatividade.Enabled)
 
