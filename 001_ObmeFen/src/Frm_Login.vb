@@ -396,12 +396,16 @@ Public Class Frm_Login
     End Sub
 
 
+    ' Uppercase hex of a SHA-256 of the administrative password, checked by both password prompts. The
+    ' comparison is case-sensitive and BitConverter produces uppercase, so this literal must stay uppercase.
+    Private Const senhaCorreta As String = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235"
+
     ' --- ABRIR ACESSO COM SENHA ---
     Private Sub BTN_Acionado_Click(sender As Object, e As EventArgs)
 
         Dim senha As String = InputBox("Digite a senha para acesso", "Senha")
 
-        If GerarHashSenha(senha) = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235" Then
+        If GerarHashSenha(senha) = senhaCorreta Then
 
             Using frm As New Frm_ConfServer()
                 frm.ShowDialog(Me)
@@ -543,9 +547,6 @@ Public Class Frm_Login
             End If
 
             Dim senhaDigitada As String = txtSenha.Text
-            ' Uppercase hex of a SHA-256. The comparison is case-sensitive and BitConverter
-            ' produces uppercase, so this literal must stay uppercase.
-            Dim senhaCorreta As String = "B48BDEB20EDDCFC9ED56F732BB330B8E56D9F6D2265DCE38C8B3AB7CB6724235"
 
             If GerarHashSenha(senhaDigitada) = senhaCorreta Then
                 Return True
