@@ -34,7 +34,7 @@ Partial Class Frm_ConfigArq
         Me.TXT_DS_PastaRaiz = New System.Windows.Forms.TextBox()
         Me.LBL_PASTA = New System.Windows.Forms.Label()
         Me.BTN_Test_API = New System.Windows.Forms.Button()
-        Me.Label21 = New System.Windows.Forms.Label()
+        Me.LBL_StatusAPI = New System.Windows.Forms.Label()
         Me.TXT_NR_TOKEN = New System.Windows.Forms.TextBox()
         Me.Label20 = New System.Windows.Forms.Label()
         Me.TXT_DS_URL = New System.Windows.Forms.TextBox()
@@ -130,7 +130,7 @@ Partial Class Frm_ConfigArq
         Me.TabPage3.Controls.Add(Me.TXT_DS_PastaRaiz)
         Me.TabPage3.Controls.Add(Me.LBL_PASTA)
         Me.TabPage3.Controls.Add(Me.BTN_Test_API)
-        Me.TabPage3.Controls.Add(Me.Label21)
+        Me.TabPage3.Controls.Add(Me.LBL_StatusAPI)
         Me.TabPage3.Controls.Add(Me.TXT_NR_TOKEN)
         Me.TabPage3.Controls.Add(Me.Label20)
         Me.TabPage3.Controls.Add(Me.TXT_DS_URL)
@@ -180,15 +180,15 @@ Partial Class Frm_ConfigArq
         Me.BTN_Test_API.Text = "Testar API"
         Me.BTN_Test_API.UseVisualStyleBackColor = False
         '
-        'Label21
+        'LBL_StatusAPI
         '
-        Me.Label21.AutoSize = True
-        Me.Label21.Font = New System.Drawing.Font("Segoe UI", 10.0!)
-        Me.Label21.Location = New System.Drawing.Point(12, 134)
-        Me.Label21.Name = "Label21"
-        Me.Label21.Size = New System.Drawing.Size(50, 19)
-        Me.Label21.TabIndex = 5
-        Me.Label21.Text = "Status:"
+        Me.LBL_StatusAPI.AutoSize = True
+        Me.LBL_StatusAPI.Font = New System.Drawing.Font("Segoe UI", 10.0!)
+        Me.LBL_StatusAPI.Location = New System.Drawing.Point(12, 134)
+        Me.LBL_StatusAPI.Name = "LBL_StatusAPI"
+        Me.LBL_StatusAPI.Size = New System.Drawing.Size(50, 19)
+        Me.LBL_StatusAPI.TabIndex = 5
+        Me.LBL_StatusAPI.Text = "Status:"
         '
         'TXT_NR_TOKEN
         '
@@ -365,7 +365,7 @@ Partial Class Frm_ConfigArq
     Friend WithEvents CK_IN_API As CheckBox
     Friend WithEvents TXT_DS_URL As TextBox
     Friend WithEvents Label4 As Label
-    Friend WithEvents Label21 As Label
+    Friend WithEvents LBL_StatusAPI As Label
     Friend WithEvents TXT_NR_TOKEN As TextBox
     Friend WithEvents Label20 As Label
     Friend WithEvents BTN_Test_API As Button

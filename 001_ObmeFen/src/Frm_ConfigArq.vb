@@ -18,7 +18,7 @@ Public Class Frm_ConfigArq
         Me.CK_IN_API.Checked = False
         Me.TXT_DS_URL.Text = ""
         Me.TXT_NR_TOKEN.Text = ""
-        Me.Label21.Text = "Status: NÃO TESTADO"
+        Me.LBL_StatusAPI.Text = "Status: NÃO TESTADO"
 
         Me.CK_IN_PastaLocal.Checked = False
         Me.TXT_DS_PastaLocal.Text = ""
@@ -80,7 +80,7 @@ Public Class Frm_ConfigArq
         Me.BTN_Test_PastaAPI.Enabled = Me.CK_IN_API.Checked
 
         ' Turning the API off drops any earlier test result.
-        If Not Me.CK_IN_API.Checked Then Me.Label21.Text = "Status: NÃO TESTADO"
+        If Not Me.CK_IN_API.Checked Then Me.LBL_StatusAPI.Text = "Status: NÃO TESTADO"
 
     End Sub
 
@@ -340,7 +340,7 @@ Public Class Frm_ConfigArq
 
         Try
 
-            Me.Label21.Text = "Status: TESTANDO..."
+            Me.LBL_StatusAPI.Text = "Status: TESTANDO..."
             Me.TSS_Status.Text = "TESTANDO CONEXÃO COM A API..."
             Dim vl_ds_url_status As String = Me.TXT_DS_URL.Text.Trim().TrimEnd("/"c) & "/api/arquivos/status"
 
@@ -363,8 +363,8 @@ Public Class Frm_ConfigArq
                     Dim vl_ds_body As String = Await respStatus.Content.ReadAsStringAsync()
 
                     If respStatus.IsSuccessStatusCode Then
-                        Me.Label21.Text = "Status: CONECTADO"
-                        Me.Label21.ForeColor = System.Drawing.Color.Green
+                        Me.LBL_StatusAPI.Text = "Status: CONECTADO"
+                        Me.LBL_StatusAPI.ForeColor = System.Drawing.Color.Green
 
                         Me.TSS_Status.Text = "CONEXÃO COM A API REALIZADA COM SUCESSO."
 
@@ -372,8 +372,8 @@ Public Class Frm_ConfigArq
                         Me.TXT_DS_PastaRaiz.Visible = True
                         Me.BTN_Test_PastaAPI.Visible = True
                     Else
-                        Me.Label21.Text = "Status: FALHOU"
-                        Me.Label21.ForeColor = System.Drawing.Color.Red
+                        Me.LBL_StatusAPI.Text = "Status: FALHOU"
+                        Me.LBL_StatusAPI.ForeColor = System.Drawing.Color.Red
 
                         Me.TSS_Status.Text = "ERRO AO CONECTAR NA API: " & vl_ds_body
                     End If
@@ -383,8 +383,8 @@ Public Class Frm_ConfigArq
             End Using
 
         Catch ex As Exception
-            Me.Label21.Text = "Status: FALHOU"
-            Me.Label21.ForeColor = System.Drawing.Color.Red
+            Me.LBL_StatusAPI.Text = "Status: FALHOU"
+            Me.LBL_StatusAPI.ForeColor = System.Drawing.Color.Red
             Me.TSS_Status.Text = "ERRO AO CONECTAR NA API: " & ex.Message
             MessageBox.Show("NÃO FOI POSSÍVEL CONECTAR NA API:" & vbCrLf & vbCrLf & ex.Message,
                             "ObmeFen", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -24,7 +24,7 @@ Partial Class Frm_Login
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Frm_Login))
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.Btn_Servidor = New System.Windows.Forms.Button()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Label6 = New System.Windows.Forms.Label()
@@ -46,7 +46,7 @@ Partial Class Frm_Login
         'Panel1
         '
         Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(56, Byte), Integer), CType(CType(61, Byte), Integer), CType(CType(74, Byte), Integer))
-        Me.Panel1.Controls.Add(Me.Button1)
+        Me.Panel1.Controls.Add(Me.Btn_Servidor)
         Me.Panel1.Controls.Add(Me.Label5)
         Me.Panel1.Controls.Add(Me.PictureBox1)
         Me.Panel1.Dock = System.Windows.Forms.DockStyle.Left
@@ -55,15 +55,15 @@ Partial Class Frm_Login
         Me.Panel1.Size = New System.Drawing.Size(336, 313)
         Me.Panel1.TabIndex = 100
         '
-        'Button1
+        'Btn_Servidor
         '
-        Me.Button1.FlatAppearance.BorderSize = 0
-        Me.Button1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
-        Me.Button1.Location = New System.Drawing.Point(3, 3)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(75, 44)
-        Me.Button1.TabIndex = 4
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.Btn_Servidor.FlatAppearance.BorderSize = 0
+        Me.Btn_Servidor.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.Btn_Servidor.Location = New System.Drawing.Point(3, 3)
+        Me.Btn_Servidor.Name = "Btn_Servidor"
+        Me.Btn_Servidor.Size = New System.Drawing.Size(75, 44)
+        Me.Btn_Servidor.TabIndex = 4
+        Me.Btn_Servidor.UseVisualStyleBackColor = True
         '
         'Label5
         '
@@ -253,7 +253,7 @@ Partial Class Frm_Login
     Friend WithEvents Label5 As Label
     Friend WithEvents StatusStrip1 As StatusStrip
     Friend WithEvents TXT_Status As ToolStripStatusLabel
-    Friend WithEvents Button1 As Button
+    Friend WithEvents Btn_Servidor As Button
     Friend WithEvents Btn_Sair As Button
     Friend WithEvents Btn_Entrar As Button
 End Class

@@ -469,7 +469,7 @@ Public Class Frm_Login
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub Btn_Servidor_Click(sender As Object, e As EventArgs) Handles Btn_Servidor.Click
 
         If ValidarSenhaAdministrativa() = True Then
 

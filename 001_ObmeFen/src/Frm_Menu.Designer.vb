@@ -59,7 +59,7 @@ Partial Class Frm_Menu
         Me.txtProgresso = New System.Windows.Forms.TextBox()
         Me.TXT_Status = New System.Windows.Forms.TextBox()
         Me.TMR_Inatividade = New System.Windows.Forms.Timer(Me.components)
-        Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.TMR_Relogio = New System.Windows.Forms.Timer(Me.components)
         Me.IML_Modulos = New System.Windows.Forms.ImageList(Me.components)
         Me.IML_Modulos16 = New System.Windows.Forms.ImageList(Me.components)
         Me.dicaModulos = New System.Windows.Forms.ToolTip(Me.components)
@@ -385,10 +385,10 @@ Partial Class Frm_Menu
         Me.TMR_Inatividade.Enabled = True
         Me.TMR_Inatividade.Interval = 30000
         '
-        'Timer1
+        'TMR_Relogio
         '
-        Me.Timer1.Enabled = True
-        Me.Timer1.Interval = 1000
+        Me.TMR_Relogio.Enabled = True
+        Me.TMR_Relogio.Interval = 1000
         '
         'IML_Modulos
         '
@@ -528,7 +528,7 @@ Partial Class Frm_Menu
     Friend WithEvents Btn_Sair As Button
     Friend WithEvents TXT_Status As TextBox
     Friend WithEvents TMR_Inatividade As Timer
-    Friend WithEvents Timer1 As Timer
+    Friend WithEvents TMR_Relogio As Timer
     Friend WithEvents IML_Modulos As ImageList
     Friend WithEvents IML_Modulos16 As ImageList
     Friend WithEvents dicaModulos As ToolTip

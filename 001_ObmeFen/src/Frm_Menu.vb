@@ -1421,7 +1421,7 @@ Public Class Frm_Menu
     '=========================================================
     '  TIMER PRINCIPAL (relogio + status + inatividade)
     '=========================================================
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
+    Private Sub TMR_Relogio_Tick(sender As Object, e As EventArgs) Handles TMR_Relogio.Tick
 
         AtualizarRelogio()
         MostrarInatividade()
@@ -1442,7 +1442,7 @@ Public Class Frm_Menu
 
         Dim agora As Date = Date.Now
 
-        ' Timer1 ticks every second, but the labels are rewritten only when the minute changes.
+        ' TMR_Relogio ticks every second, but the labels are rewritten only when the minute changes.
         ' The initial -1 forces the first draw.
         If agora.Minute = UltimoMinutoDesenhado Then Exit Sub
         UltimoMinutoDesenhado = agora.Minute
@@ -1464,7 +1464,7 @@ Public Class Frm_Menu
 
         If lblInatividade Is Nothing Then Return
 
-        ' Timer1 keeps ticking while the lock dialog is open, and this branch shows the locked
+        ' TMR_Relogio keeps ticking while the lock dialog is open, and this branch shows the locked
         ' state instead of the idle count.
         If VR_Bloqueio Then
             lblInatividade.ForeColor = COR_AVISO_ATENCAO

@@ -89,7 +89,7 @@ Public Class TestesMenu
             Caixas.Textos.Clear()
             Itens()
             Login.Show()
-            Login.Button1.PerformClick()
+            Login.Btn_Servidor.PerformClick()
             Assert.Equal({"Frm_InstalarModulos", "Frm_Atualizacoes", "Frm_ConfigArq", "Frm_ConfServer", "Frm_ConfServer"}, Abertos)
             Assert.Empty(Caixas.Textos)
             Assert.Equal((0, "NENHUM SERVIDOR CONFIGURADO."), (Login.CB_Empresa.Items.Count, Login.TXT_Status.Text))
@@ -271,12 +271,12 @@ Public Class TestesMenu
             Tela.TXT_DS_URL.Text = API
             Tela.TXT_NR_TOKEN.Text = "errado"
             Tela.BTN_Test_API.PerformClick()
-            Assert.True(Esperar(Function() Tela.Label21.Text = "Status: FALHOU"))
+            Assert.True(Esperar(Function() Tela.LBL_StatusAPI.Text = "Status: FALHOU"))
             Assert.Equal("ERRO AO CONECTAR NA API: ""TOKEN INVÁLIDO OU AUSENTE.""", Tela.TSS_Status.Text)
 
             Tela.TXT_NR_TOKEN.Text = TOKEN
             Tela.BTN_Test_API.PerformClick()
-            Assert.True(Esperar(Function() Tela.Label21.Text = "Status: CONECTADO"))
+            Assert.True(Esperar(Function() Tela.LBL_StatusAPI.Text = "Status: CONECTADO"))
             Assert.True(Tela.TXT_DS_PastaRaiz.Visible)
 
             Tela.TXT_DS_PastaRaiz.Text = Path.Combine(Raiz, "nao-existe")
