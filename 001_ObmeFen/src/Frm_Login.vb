@@ -65,7 +65,7 @@ Public Class Frm_Login
     Private Function MaquinaExiste(IDMaquina As Integer) As Boolean
         Try
             ' Needs VR_GB_DS_ConexaoBD, which is only built after a server is chosen in
-            ' BTN_Gravar_Click.
+            ' Btn_Entrar_Click.
             Using DS_conexao As New SqlConnection(VR_GB_DS_ConexaoBD)
                 Using DS_comando As New SqlCommand("SELECT COUNT(*) FROM GC_Maquinas WHERE ID_Maq = @ID_Maq", DS_conexao)
                     DS_comando.Parameters.Add("@ID_Maq", SqlDbType.Int).Value = IDMaquina
@@ -114,7 +114,7 @@ Public Class Frm_Login
 
 
     ' Gravar login/senha ao clicar
-    Private Sub BTN_Gravar_Click(sender As Object, e As EventArgs) Handles Btn_Entrar.Click
+    Private Sub Btn_Entrar_Click(sender As Object, e As EventArgs) Handles Btn_Entrar.Click
         ' The combo is a DropDownList, so Text is empty or one of the loaded names.
         If String.IsNullOrWhiteSpace(CB_Empresa.Text) Then
             Status("Selecione um servidor para conexão.")
@@ -246,8 +246,8 @@ Public Class Frm_Login
         If VL_ID_Maq = 0 OrElse Not MaquinaExiste(VL_ID_Maq) Then
             Status("MÁQUINA NÃO CONFIGURADA.")
 
-            Using NovoAtend As New Frm_ConfigMaq()
-                NovoAtend.ShowDialog(Me)
+            Using TelaMaquina As New Frm_ConfigMaq()
+                TelaMaquina.ShowDialog(Me)
             End Using
 
             VL_ID_Maq = ObterIDMaquina()
@@ -577,9 +577,5 @@ Public Class Frm_Login
 
     End Function
 
-
-    Private Sub Btn_Entrar_Click(sender As Object, e As EventArgs) Handles Btn_Entrar.Click
-
-    End Sub
 
 End Class

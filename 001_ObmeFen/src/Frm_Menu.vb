@@ -1546,9 +1546,9 @@ Public Class Frm_Menu
 
         card.Controls.AddRange(New Control() {monograma, nome})
 
-        Dim PROD_LABELS() As Control = {card, monograma, nome}
+        Dim controlesDoProduto() As Control = {card, monograma, nome}
 
-        For Each ctrl In PROD_LABELS
+        For Each ctrl In controlesDoProduto
             AddHandler ctrl.MouseEnter, AddressOf Produto_MouseEnter
             AddHandler ctrl.MouseLeave, AddressOf Produto_MouseLeave
             AddHandler ctrl.Click, AddressOf Produto_Click
@@ -2062,7 +2062,7 @@ Public Class Frm_Menu
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub MigrarArquivos_Click(sender As Object, e As EventArgs)
 
         Dim VR_DS_PATH_DESTINO As String = "\\SERVIDOR\A3Arquivos"
         Dim VR_ID_TP_ARQUIVO As Integer = 1

@@ -8,18 +8,18 @@ Public Class Frm_Sobre
 
     Private Sub CarregarInformacoes()
         ' Globals are read once so every label comes from the same licence and module state.
-        Dim CLS_Licenca = VR_Licenca
+        Dim Licenca = VR_Licenca
         Dim Modulos = VR_Modulos
         LBL_Versao.Text = "VERSÃO: " & My.Application.Info.Version.ToString
 
-        If CLS_Licenca Is Nothing Then
+        If Licenca Is Nothing Then
             LBL_Cliente.Text = "CLIENTE: NÃO IDENTIFICADO"
             LBL_Licenca.Text = "LICENÇA: NÃO CARREGADA"
             LBL_Validade.Text = "VALIDADE: —"
         Else
-            LBL_Cliente.Text = "CLIENTE: " & CLS_Licenca.VR_DS_Cliente
-            LBL_Licenca.Text = "LICENÇA: " & CLS_Licenca.VR_NR_Licenca
-            LBL_Validade.Text = "VALIDADE: " & CLS_Licenca.VR_DT_Val.ToString("dd/MM/yyyy")
+            LBL_Cliente.Text = "CLIENTE: " & Licenca.VR_DS_Cliente
+            LBL_Licenca.Text = "LICENÇA: " & Licenca.VR_NR_Licenca
+            LBL_Validade.Text = "VALIDADE: " & Licenca.VR_DT_Val.ToString("dd/MM/yyyy")
         End If
 
         If String.IsNullOrWhiteSpace(VR_GB_NM_Usuario) Then
@@ -32,7 +32,7 @@ Public Class Frm_Sobre
         LBL_Banco.Text = "BANCO: " & If(String.IsNullOrWhiteSpace(VR_NM_BDSERVER), "—", VR_NM_BDSERVER)
 
         LBL_Instalacao.Text = "INSTALAÇÃO: " & PastaModulos
-        LBL_Modulos.Text = "MÓDULOS: " & ObterTextoModulos(CLS_Licenca, Modulos)
+        LBL_Modulos.Text = "MÓDULOS: " & ObterTextoModulos(Licenca, Modulos)
     End Sub
 
     ''' <summary>

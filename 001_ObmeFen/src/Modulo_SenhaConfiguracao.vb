@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Proteção por senha das telas de configuração.
 ''' </summary>
-Public Module Bootstrap
+Public Module Modulo_SenhaConfiguracao
 
     ''' <summary>Senha que protege as telas de configuração.</summary>
     Public Const SENHA_CONFIG As String = "<senha-de-configuracao>"
