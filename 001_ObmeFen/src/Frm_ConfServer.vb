@@ -102,31 +102,31 @@ Public Class Frm_ConfServer
         ' Each check fails only when the field is blank in all three connections, so partly filled
         ' connections pass; a blank IP is caught later in Retorn_Empresa.
         If TXT_IP_Server1.Text = "" And TXT_IP_Server2.Text = "" And TXT_IP_Server3.Text = "" Then
-            MsgBox("IP do servidor em branco.", 64, "Atenção!")
+            MsgBox("IP do servidor em branco.", MsgBoxStyle.Information, "Atenção!")
             TXT_IP_Server1.Focus()
             Exit Sub
         End If
 
         If TXT_NM_Server1.Text = "" And TXT_NM_Server2.Text = "" And TXT_NM_Server3.Text = "" Then
-            MsgBox("Descrição do servidor em branco.", 64, "Atenção!")
+            MsgBox("Descrição do servidor em branco.", MsgBoxStyle.Information, "Atenção!")
             TXT_NM_Server1.Focus()
             Exit Sub
         End If
 
         If TXT_NM_BD1.Text = "" And TXT_NM_BD2.Text = "" And TXT_NM_BD3.Text = "" Then
-            MsgBox("Nome do banco de dados em branco.", 64, "Atenção!")
+            MsgBox("Nome do banco de dados em branco.", MsgBoxStyle.Information, "Atenção!")
             TXT_NM_BD1.Focus()
             Exit Sub
         End If
 
         If TXT_DS_Login1.Text = "" And TXT_DS_Login2.Text = "" And TXT_DS_Login3.Text = "" Then
-            MsgBox("Login do servidor em branco.", 64, "Atenção!")
+            MsgBox("Login do servidor em branco.", MsgBoxStyle.Information, "Atenção!")
             TXT_DS_Login1.Focus()
             Exit Sub
         End If
 
         If TXT_DS_Senha1.Text = "" And TXT_DS_Senha2.Text = "" And TXT_DS_Senha3.Text = "" Then
-            MsgBox("Senha para conexão do servidor em branco.", 64, "Atenção!")
+            MsgBox("Senha para conexão do servidor em branco.", MsgBoxStyle.Information, "Atenção!")
             TXT_DS_Senha1.Focus()
             Exit Sub
         End If

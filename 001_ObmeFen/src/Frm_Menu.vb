@@ -256,7 +256,7 @@ Public Class Frm_Menu
                 KCard.Controls.Add(New Panel() With {
                     .Dock = DockStyle.Top,
                     .Height = 3,
-                    .BackColor = Color.FromArgb(37, 22, 171)
+                    .BackColor = COR_DESTAQUE
                 })
 
                 ' The module name sits at x = 245, to the right of the 198 px title that starts at
@@ -285,7 +285,7 @@ Public Class Frm_Menu
                 End If
 
                 '-- o indicador, formatado pela Unidade
-                Dim VR_LBL_KPI = NovoLabel(FormatarKPI(VR_Valor, VR_Row("DS_Unidade").ToString()), 20, FontStyle.Bold, Color.FromArgb(37, 22, 171), 10, 32)
+                Dim VR_LBL_KPI = NovoLabel(FormatarKPI(VR_Valor, VR_Row("DS_Unidade").ToString()), 20, FontStyle.Bold, COR_DESTAQUE, 10, 32)
 
                 KCard.Controls.Add(VR_LBL_KPI)
 

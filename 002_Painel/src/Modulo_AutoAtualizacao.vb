@@ -49,7 +49,7 @@ Public Module Modulo_AutoAtualizacao
         Try
             ' Lê o manifesto e pega a versão e o pacote deste sistema
             Dim VR_Partes() As String = Nothing
-            For Each VR_Linha In Encoding.UTF8.GetString(Baixar("/obmefen/manifesto.txt")).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            For Each VR_Linha In Encoding.UTF8.GetString(Baixar(ArquivoManifesto)).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
                 Dim VR_Item() As String = VR_Linha.Split("|"c)
                 If VR_Item.Length = 5 AndAlso VR_Item(0).Trim().Equals(VR_CD_Sistema, StringComparison.OrdinalIgnoreCase) Then VR_Partes = VR_Item
             Next
