@@ -13,9 +13,6 @@ Public Class Cls_Criptografar
     Public Function Criptografar(VR_Texto As String) As String
 
         Dim VR_TextoCriptografado() As Byte
-        Dim VR_TextoOriginal As String = ""
-
-        VR_TextoOriginal = VR_Texto
 
         ' Key and IV come from one derivation, in this order: the first 16 bytes for the key,
         ' the next 16 for the IV. Descriptografar must derive them identically.
@@ -25,7 +22,7 @@ Public Class Cls_Criptografar
         VR_Objeto_Algoritmo.IV = VR_Objeto_Rfc2898_1.GetBytes(16)
 
         ' UTF-16 bytes, two per character; Descriptografar decodes with the same encoding.
-        Dim VR_Textodescriptografadobytes() As Byte = New UnicodeEncoding().GetBytes(VR_TextoOriginal)
+        Dim VR_Textodescriptografadobytes() As Byte = New UnicodeEncoding().GetBytes(VR_Texto)
 
         Using VR_Objeto_StreamDescriptografado As New MemoryStream(VR_Textodescriptografadobytes)
 

@@ -157,7 +157,7 @@ Public Class Frm_ConfServer
         Try
             Escreve("ACESSANDO CONEXÃO DO PRIMEIRO SERVIDOR.")
             ' Connection 1 is always tried, even when it is blank.
-            Dim deu1 As Boolean = Retorn_Empresa(CStr(1), VR_ID_Server1, VR_NM_Server1, VR_DS_Login1, VR_DS_Senha1, VR_NM_BD1)
+            Dim deu1 As Boolean = Retorn_Empresa("1", VR_ID_Server1, VR_NM_Server1, VR_DS_Login1, VR_DS_Senha1, VR_NM_BD1)
             MostrarSituacao(Lbl_Sit1, Nothing, True, deu1)
             Escreve(If(deu1, "CONFIGURADO REGISTRO PARA PRIMEIRO SERVIDOR.", "NÃO FOI POSSÍVEL CONFIGURAR PRIMEIRO SERVIDOR."))
             VR_ConectouPeloMenos = VR_ConectouPeloMenos Or deu1
@@ -165,7 +165,7 @@ Public Class Frm_ConfServer
             ' Connections 2 and 3 are tried only when their name is filled, not their IP.
             If VR_NM_Server2 <> "" Then
                 Escreve("ACESSANDO CONEXÃO DO SEGUNDO SERVIDOR.")
-                Dim deu2 As Boolean = Retorn_Empresa(CStr(2), VR_ID_Server2, VR_NM_Server2, VR_DS_Login2, VR_DS_Senha2, VR_NM_BD2)
+                Dim deu2 As Boolean = Retorn_Empresa("2", VR_ID_Server2, VR_NM_Server2, VR_DS_Login2, VR_DS_Senha2, VR_NM_BD2)
                 MostrarSituacao(Lbl_Sit2, Nothing, True, deu2)
                 Escreve(If(deu2, "CONFIGURADO REGISTRO PARA SEGUNDO SERVIDOR.", "NÃO FOI POSSÍVEL CONFIGURAR SEGUNDO SERVIDOR."))
                 VR_ConectouPeloMenos = VR_ConectouPeloMenos Or deu2
@@ -173,7 +173,7 @@ Public Class Frm_ConfServer
 
             If VR_NM_Server3 <> "" Then
                 Escreve("ACESSANDO CONEXÃO DO TERCEIRO SERVIDOR.")
-                Dim deu3 As Boolean = Retorn_Empresa(CStr(3), VR_ID_Server3, VR_NM_Server3, VR_DS_Login3, VR_DS_Senha3, VR_NM_BD3)
+                Dim deu3 As Boolean = Retorn_Empresa("3", VR_ID_Server3, VR_NM_Server3, VR_DS_Login3, VR_DS_Senha3, VR_NM_BD3)
                 MostrarSituacao(Lbl_Sit3, Nothing, True, deu3)
                 Escreve(If(deu3, "CONFIGURADO REGISTRO PARA TERCEIRO SERVIDOR.", "NÃO FOI POSSÍVEL CONFIGURAR TERCEIRO SERVIDOR."))
                 VR_ConectouPeloMenos = VR_ConectouPeloMenos Or deu3

@@ -715,10 +715,8 @@ Public Class Frm_Menu
         End If
 
         Try
-            Dim MAQ_ID As Integer = 0
-
             ' 0 means no machine row was registered for this session, and the UPDATE is skipped.
-            Integer.TryParse(VR_ID_MAQ, MAQ_ID)
+            Dim MAQ_ID As Integer = VR_ID_MAQ
 
             If MAQ_ID <> 0 Then
 
@@ -1137,14 +1135,13 @@ Public Class Frm_Menu
     Private Shared Function CardDe(remetente As Object) As Panel
         ' Walks up from the sender to the first Panel whose Tag is a Cls_Modulos. A sender that is
         ' not a Control gives Nothing.
-        For Each ctrl As Control In New Control() {TryCast(remetente, Control)}
-            While ctrl IsNot Nothing
-                If TypeOf ctrl Is Panel AndAlso TypeOf ctrl.Tag Is Cls_Modulos Then
-                    Return CType(ctrl, Panel)
-                End If
-                ctrl = ctrl.Parent
-            End While
-        Next
+        Dim ctrl As Control = TryCast(remetente, Control)
+        While ctrl IsNot Nothing
+            If TypeOf ctrl Is Panel AndAlso TypeOf ctrl.Tag Is Cls_Modulos Then
+                Return CType(ctrl, Panel)
+            End If
+            ctrl = ctrl.Parent
+        End While
         Return Nothing
     End Function
 

@@ -18,8 +18,7 @@ Public Class SETABD
 
     Public Function RetornaStr_Conexao(ByVal VR_NM_Server As String, ByVal VR_DS_Login As String, ByVal VR_DS_Senha As String, ByVal VR_NM_BD As String) As String
 
-        Dim VR_SQLConnect As String = "server=" + VR_NM_Server + ";database=" + VR_NM_BD + ";Persist Security Info=True;User ID=" + VR_DS_Login + ";Password=" + VR_DS_Senha
-        Return VR_SQLConnect
+        Return "server=" + VR_NM_Server + ";database=" + VR_NM_BD + ";Persist Security Info=True;User ID=" + VR_DS_Login + ";Password=" + VR_DS_Senha
 
     End Function
 

@@ -203,8 +203,8 @@ Public Class Frm_Painel
         Dim VR_DS_Unidade As String = VR_Linha("DS_Unidade").ToString()
         Dim VR_TX_Status As String = "SEM META"
         Dim VR_TX_Meta As String = "SEM META"
-        Dim VR_CO_Status As Color = Color.FromArgb(CByte(138), CByte(148), CByte(166))
-        Dim VR_CO_Valor As Color = Color.FromArgb(CByte(196), CByte(203), CByte(214))
+        Dim VR_CO_Status As Color = Color.FromArgb(138, 148, 166)
+        Dim VR_CO_Valor As Color = Color.FromArgb(196, 203, 214)
 
         If Not IsDBNull(VR_Linha("VL_Meta")) Then
             Dim VR_Meta As Decimal = VR_Linha("VL_Meta")
@@ -214,7 +214,7 @@ Public Class Frm_Painel
             Dim VR_IN_NaMeta As Boolean = If(VR_IN_Sentido, VR_Valor <= VR_Meta, VR_Valor >= VR_Meta)
 
             VR_TX_Status = If(VR_IN_NaMeta, "NA META", "FORA DA META")
-            VR_CO_Status = If(VR_IN_NaMeta, Color.FromArgb(CByte(52), CByte(199), CByte(123)), Color.FromArgb(CByte(240), CByte(82), CByte(82)))
+            VR_CO_Status = If(VR_IN_NaMeta, Color.FromArgb(52, 199, 123), Color.FromArgb(240, 82, 82))
             VR_CO_Valor = VR_CO_Status
             VR_TX_Meta = "META: " & If(VR_IN_Sentido, "ATÉ " & FormatarKPI(VR_Meta, VR_DS_Unidade), FormatarKPI(VR_Meta, VR_DS_Unidade) & " OU MAIS")
         End If
@@ -248,7 +248,7 @@ Public Class Frm_Painel
             .Font = New Font("Segoe UI", 19 * VR_Zoom, FontStyle.Regular, GraphicsUnit.Pixel), .Location = New Point(CInt(32 * VR_Zoom), VR_LBL_KPI.Bottom)}
         VR_Ret.Controls.Add(VR_LBL_Modulo)
 
-        Dim VR_LBL_Meta As New Label With {.Text = VR_TX_Meta, .AutoSize = True, .ForeColor = Color.FromArgb(CByte(196), CByte(203), CByte(214)),
+        Dim VR_LBL_Meta As New Label With {.Text = VR_TX_Meta, .AutoSize = True, .ForeColor = Color.FromArgb(196, 203, 214),
             .Font = New Font("Segoe UI", 26 * VR_Zoom, FontStyle.Regular, GraphicsUnit.Pixel)}
         VR_Ret.Controls.Add(VR_LBL_Meta)
         VR_LBL_Meta.Location = New Point(CInt(32 * VR_Zoom), VR_H - CInt(28 * VR_Zoom) - VR_LBL_Meta.PreferredHeight)
