@@ -181,7 +181,7 @@ Public Class Frm_Lembrete
         CM.Parameters("@VR_TP_Acao").Value = VR_TP_Acao
 
         Try
-            CN.Open() : CM.ExecuteNonQuery() : CN.Close()
+            CN.Open() : CM.ExecuteNonQuery()
             Dim VR_DS_RETORNO = CM.Parameters("@VR_DS_RETORNO").Value.ToString
             TXT_Status.Text = VR_DS_RETORNO
             ' Success is decided by the returned text, which is shown in the status bar either
